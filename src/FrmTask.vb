@@ -129,7 +129,7 @@ Public Class FrmTask
         url = "https://s.hc360.com/company/search.html?kwd=" & Me.TaskTitle & "&k=" & s3 & "&z=" & zt & "&range=" & s4
         gc = New SumGetCls
         Me.TextBox1.AppendText(Now & " " & url)
-        strPage = gc.GetPageCode(url, "utf8", 120000, False, "", 0, "", "", "", Nothing)
+        strPage = gc.GetPageCode(url, "gb2312", 120000, False, "", 0, "", "", "", Nothing)
         ' The file holds only the most recent page fetched.
         If IO.File.Exists(Application.StartupPath & "\1Code.txt") Then IO.File.Delete(Application.StartupPath & "\1Code.txt")
         IO.File.AppendAllText(Application.StartupPath & "\1Code.txt", strPage)

@@ -40,7 +40,7 @@ Partial Class FrmView
         Me.ClientSize = New System.Drawing.Size(434, 362)
         Me.Controls.Add(Me.TextBox1)
         Me.Name = "FrmView"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "查看内容"
         Me.ResumeLayout(False)
         Me.PerformLayout()
