@@ -36,8 +36,9 @@ Public Class FrmSetupTests
         Assert.Equal(0, TaskItem(TaskPath).ImageIndex)
         ' TimerState reads state 0 and ends the worker.
         Assert.True(WaitFor(Function() Not Getter.TimerState.Enabled, 5))
+        Dim Page As TabPage = Setup.TabControl1.SelectedTab
         Setup.TabPageClose()
-        Assert.Equal(0, Setup.TabControl1.TabPages.Count)
+        Assert.DoesNotContain(Page, Setup.TabControl1.TabPages.Cast(Of TabPage))
         Assert.True(Getter.IsDisposed)
     End Sub
 

@@ -30,7 +30,7 @@ Module Ui
         Return True
     End Function
 
-    ' Runs the action, answering each modal window it opens with the given result; returns the
+    ' Runs the action, answering each modal window it opens (OK or Cancel); returns the
     ' text that those windows held (caption and message).
     Public Function Dialogs(ByVal Action As Action, Optional ByVal Answer As DialogResult = DialogResult.Cancel) As String
         Dim Seen As New Text.StringBuilder
@@ -42,7 +42,9 @@ Module Ui
                                         For Each Field In f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                                             If Field.FieldType Is GetType(String) Then Seen.Append(Field.GetValue(f)).Append("|")
                                         Next
-                                        f.DialogResult = Answer
+                                        ' Mono's message box takes OK only from its first (default) button.
+                                        Dim Buttons = f.GetType().GetField("buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                        If Answer = DialogResult.OK AndAlso Buttons IsNot Nothing Then CType(Buttons.GetValue(f), Button())(0).PerformClick() Else f.DialogResult = Answer
                                     Next
                                 End Sub
         Closer.Start()
@@ -96,6 +98,11 @@ Module Ui
     ' The FrmGet in the main window's selected tab.
     Public Function OpenTab() As Global.GetHc360.FrmGet
         Return Forms.FrmSetup.TabControl1.SelectedTab.Controls.OfType(Of Global.GetHc360.FrmGet).First()
+    End Function
+
+    ' The member ids in a FrmGet's grid, leaving out the grid's empty new-row line.
+    Public Function Members(ByVal Getter As Global.GetHc360.FrmGet) As String()
+        Return Getter.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(2).Value)).ToArray()
     End Function
 
     Public Function SearchUrl(ByVal Kwd As String) As String
