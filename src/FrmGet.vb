@@ -319,6 +319,7 @@ Public Class FrmGet
         ' Covers t being Nothing when Load left early at the unregistered limit without starting a
         ' thread.
         On Error Resume Next
+        SoTrue = False
         t.Abort()
     End Sub
     Private Sub FrmGet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -353,6 +354,7 @@ Public Class FrmGet
             ' and stops the worker on state 0 or 2.
             Me.TimerState.Enabled = True
             Me.TimerRun.Enabled = True
+            SoTrue = True
             t = New Threading.Thread(AddressOf SearchStart)
             t.IsBackground = True
             t.Start()
@@ -581,6 +583,9 @@ Public Class FrmGet
     ''' </summary>
     Private Sub SearchList()
         On Error Resume Next
+        ' Under Mono, On Error Resume Next also swallows the abort from TimerState and
+        ' FormClosing, so the worker checks SoTrue, which they clear, before each page and item.
+        If Not SoTrue Then Exit Sub
         ' Both sides are compared numerically; for example, 500 collected against AllNum "500"
         ' ends the task as done.
         If GetAllNum >= XML_AllNum Or PageID > XML_AllPage Then
@@ -631,6 +636,7 @@ Public Class FrmGet
             iq = 1
         End If
         For i = iq To m
+            If Not SoTrue Then Exit Sub
             If i > 0 Then
                 ' The member ID is taken from the first of three patterns that yields text. An
                 ' item matching none of them is skipped without a fetch.

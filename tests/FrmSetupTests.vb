@@ -21,7 +21,7 @@ Public Class FrmSetupTests
     Public Sub StartOpensATabThatCollectsAndStopEndsIt()
         UseSite()
         Dim Setup = MainWindow()
-        Dim TaskPath As String = MakeTask("startstop", "20", "1", SearchUrl("水泵"))
+        Dim TaskPath As String = MakeTask("startstop", "130", "5", SearchUrl("阀门") & "&pnum={page}")
         RunCommand(TaskPath, Setup.开始任务SToolStripMenuItem)
         Dim Getter = OpenTab()
         Assert.Same(Getter, Setup.TaskHash(TaskPath))
@@ -36,6 +36,12 @@ Public Class FrmSetupTests
         Assert.Equal(0, TaskItem(TaskPath).ImageIndex)
         ' TimerState reads state 0 and ends the worker.
         Assert.True(WaitFor(Function() Not Getter.TimerState.Enabled, 5))
+        ' The record in hand may still be saved; after it nothing more is collected.
+        WaitFor(Function() False, 1)
+        Dim Collected As String = TaskValue(TaskPath, "FinishNum")
+        WaitFor(Function() False, 2)
+        Assert.Equal(Collected, TaskValue(TaskPath, "FinishNum"))
+        Assert.Equal(0, TaskItem(TaskPath).ImageIndex)
         Dim Page As TabPage = Setup.TabControl1.SelectedTab
         Setup.TabPageClose()
         Assert.DoesNotContain(Page, Setup.TabControl1.TabPages.Cast(Of TabPage))
