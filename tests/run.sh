@@ -7,7 +7,7 @@ export SITE_STATE=${SITE_STATE:-$root/stubs/site/obj/state}
 dotnet build -v q -nologo "$root/tests/GetHc360.Tests.vbproj" >/dev/null
 dotnet build -v q -nologo "$root/stubs/site/Site.vbproj" -o "$SITE_STATE/bin" >/dev/null
 cd "$root/tests/bin/Debug/net48"
-export HOME=$SITE_STATE/home MONO_IOMAP=all LANG=zh_CN.GB2312
+export HOME=$SITE_STATE/home MONO_IOMAP=all LANG=zh_CN.GB2312 http_proxy=http://127.0.0.1:18360
 run=(timeout 1200 mono xunit.console.exe GetHc360.Tests.dll -noappdomain -noshadow -parallel none -xml results.xml "$@")
 status=0
 if [ -n "$DISPLAY" ]; then "${run[@]}" || status=$?; else xvfb-run -a -s "-screen 0 1024x768x24" "${run[@]}" || status=$?; fi
