@@ -79,7 +79,7 @@ Namespace Global.System.Windows.Forms
             End If
             Busy = True
             SetStatus("正在打开网页 " & Address.ToString)
-            Dim Handle As IntPtr = Me.Handle
+            If Not IsHandleCreated Then CreateHandle() ' BeginInvoke needs it
             Dim Loader As New Threading.Thread(Sub() Load(Address))
             Loader.IsBackground = True
             Loader.Start()
