@@ -8,8 +8,7 @@ Public Class CrawlTests
     End Function
 
     Private Function StoredRows(ByVal Name As String) As Long
-        Using Db As New SqliteConnection("Data Source=" & Application.StartupPath & "/Data/" & Name & ".mdb")
-            Db.Open()
+        Using Db = TaskDb(Name)
             Return CLng(New SqliteCommand("SELECT COUNT(*) FROM DataList", Db).ExecuteScalar())
         End Using
     End Function
@@ -19,8 +18,7 @@ Public Class CrawlTests
         UseSite()
         MainWindow()
         Dim TaskPath As String = MakeTask("pumps", "20", "1", SearchUrl("水泵"))
-        Using Db As New SqliteConnection("Data Source=" & Application.StartupPath & "/Data/pumps.mdb")
-            Db.Open()
+        Using Db = TaskDb("pumps")
             Call New SqliteCommand("INSERT INTO DataList (CompanyName, AlibabaID) VALUES ('stored', 'jssb002')", Db).ExecuteNonQuery()
         End Using
         Dim Getter = Start(TaskPath)

@@ -34,8 +34,7 @@ Public Class TaskDataTests
     Public Sub ViewingDataShowsTheStoredRowsAndTheGridMenuWorksOnThem()
         Dim Setup = MainWindow()
         Dim TaskPath As String = MakeTask("viewed", "2", "1", SearchUrl("水泵"))
-        Using Db As New SqliteConnection("Data Source=" & Application.StartupPath & "/Data/viewed.mdb")
-            Db.Open()
+        Using Db = TaskDb("viewed")
             For Each Row As String() In {New String() {"甲阀门有限公司", "jiafm"}, New String() {"乙水泵有限公司", "yisb"}}
                 Using Insert As New SqliteCommand("INSERT INTO DataList (CompanyName, AlibabaID, LinkMan) VALUES (?, ?, '张三')", Db)
                     Insert.Parameters.Add(New SqliteParameter With {.Value = Row(0)})

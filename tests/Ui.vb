@@ -100,6 +100,13 @@ Module Ui
         Return Forms.FrmSetup.TabControl1.SelectedTab.Controls.OfType(Of Global.GetHc360.FrmGet).First()
     End Function
 
+    ' A task's database (Data\<name>.mdb), opened straight through SQLite.
+    Public Function TaskDb(ByVal Name As String) As Mono.Data.Sqlite.SqliteConnection
+        Dim Db As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Application.StartupPath & "/Data/" & Name & ".mdb")
+        Db.Open()
+        Return Db
+    End Function
+
     ' The member ids in a FrmGet's grid, leaving out the grid's empty new-row line.
     Public Function Members(ByVal Getter As Global.GetHc360.FrmGet) As String()
         Return Getter.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(2).Value)).ToArray()
