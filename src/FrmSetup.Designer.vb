@@ -221,7 +221,7 @@ Partial Class FrmSetup
         Me.MainMenuStrip = Me.MenuStrip1
         Me.Name = "FrmSetup"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FrmSetup"
+        Me.Text = "慧聪网会员信息采集软件"
         Me.MenuStrip1.ResumeLayout(False)
         Me.MenuStrip1.PerformLayout()
         Me.SplitContainer1.Panel1.ResumeLayout(False)

@@ -74,10 +74,10 @@ Public Class FrmTask
                 s = gc.GetContent(strPage, "共找到", "条", 0)
                 s = gc.DELHtml(s)
                 s = gc.DELSpace(s)
-                ' This assumes 24 results per page, rounded to the nearest whole number: 100
-                ' results gives 4.17, so 4. A count that is not a number throws here and ends in
+                ' This assumes 24 results per page, a last, partial page counted too: 100
+                ' results gives 5. A count that is not a number throws here and ends in
                 ' the Catch.
-                s1 = Math.Round(CInt(s) / 24, 0)
+                s1 = Math.Ceiling(CInt(s) / 24)
                 s2 = gc.GetContent(strPage, "<FORM name=frmturnpage onsubmit=", "[2]</A>", 0)
                 s2 = gc.GetContent(s2, "href=""", """>", 0)
                 If s = "" Or s1 = "" Or s2 = "" Then
@@ -140,7 +140,7 @@ Public Class FrmTask
             s2 = 1
             s_url = url
         Else
-            s2 = Math.Round(CInt(s1) / 24, 0)
+            s2 = Math.Ceiling(CInt(s1) / 24)
             s_url = gc.GetContent(strPage, "name=frmturnpage onsubmit=", "2</a>", 0)
             s_url = gc.GetContent(s_url, "href=""", """", 0)
             ' This turns "&amp;" in the copied link into "&".

@@ -45,9 +45,8 @@ Public Class FrmIE
                 '第一页地址
                 url = Me.WebBrowser1.Url.ToString
             Else
-                ' 24 results per page. Math.Round uses banker's rounding, so 100 results give 4.17
-                ' -> 4 pages and 60 give 2.5 -> 2.
-                AllPage = Math.Round(CInt(allNo) / 24, 0)
+                ' 24 results per page; a last, partial page counts too: 100 results give 5 pages.
+                AllPage = Math.Ceiling(CInt(allNo) / 24)
                 '第一页地址
                 url = gt.GetContent(tepStr, "name=frmturnpage onsubmit=", "2</a>", 0)
                 url = gt.GetContent(url, "href=""", """", 0)

@@ -10,7 +10,7 @@ Public Class BrowserTests
         Search.Button3.PerformClick()
         Dim Add = Forms.FrmTaskAdd2
         Assert.Equal("150", Add.AllNum.Text)
-        Assert.Equal("6", Add.AllPage.Text)
+        Assert.Equal("7", Add.AllPage.Text)
         Assert.Equal("https://s.hc360.com/company/search.html?kwd=&pnum={page}", Add.SoUrl.Text)
         Assert.Equal("新建任务", Add.ItemTitle.Text)
         Add.Close()
@@ -27,7 +27,7 @@ Public Class BrowserTests
         Browser.Button1.PerformClick()
         Dim Add = Forms.FrmTaskAdd2
         Assert.Equal("130", Add.AllNum.Text)
-        Assert.Equal("5", Add.AllPage.Text)
+        Assert.Equal("6", Add.AllPage.Text)
         Assert.Equal(SearchUrl("阀门") & "&pnum={page}", Add.SoUrl.Text)
         Assert.True(Browser.IsDisposed)
         Add.Close()

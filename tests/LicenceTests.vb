@@ -17,6 +17,13 @@ Public Class LicenceTests
                 Assert.StartsWith("慧聪网会员信息采集软件 [试用版] V", Setup.Text)
                 Assert.False(SoftRegTrue)
             Next
+
+            ' A text that is not three fields leaves the designer's caption, the program's name.
+            File.WriteAllText(LicensePath, "个人版||user", Text.Encoding.Default)
+            Forms.FrmSetup = Nothing
+            Setup = MainWindow()
+            Assert.Equal("慧聪网会员信息采集软件", Setup.Text)
+            Assert.False(SoftRegTrue)
         Finally
             File.Delete(LicensePath)
         End Try
