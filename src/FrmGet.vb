@@ -94,7 +94,7 @@ Public Class FrmGet
     ''' <summary>
     ''' Percent-encodes the string's bytes in the named encoding. Bytes 45 to 58, A–Z, a–z, "?",
     ''' "&amp;", "%" and "=" pass through, a space becomes "+", and any other byte becomes "%" plus
-    ''' its hex value.
+    ''' its two-digit hex value.
     ''' </summary>
     Private Function URLEncode(ByVal strParameter As String, ByVal EncodingStr As String) As String
         On Error Resume Next
@@ -108,7 +108,7 @@ Public Class FrmGet
             Case "gb2312" : bytes = System.Text.Encoding.Default.GetBytes(strParameter)
             Case "utf-8" : bytes = System.Text.Encoding.UTF8.GetBytes(strParameter)
             Case "utf32" : bytes = System.Text.Encoding.UTF32.GetBytes(strParameter)
-            Case "big5" : bytes = System.Text.Encoding.BigEndianUnicode.GetBytes(strParameter)
+            Case "big5" : bytes = System.Text.Encoding.GetEncoding("big5").GetBytes(strParameter)
             Case "utf32" : bytes = System.Text.Encoding.UTF32.GetBytes(strParameter)
             Case Else : bytes = System.Text.Encoding.Default.GetBytes(strParameter)
         End Select
@@ -122,7 +122,7 @@ Public Class FrmGet
             ElseIf tmp = 32 Then
                 reStr = reStr & "+"
             Else
-                reStr = reStr & "%" & Hex(tmp)
+                reStr = reStr & "%" & Microsoft.VisualBasic.Right("0" & Hex(tmp), 2)
             End If
         Next
         ' The whole result is lowercased, so passed-through letters change too. For example, "AB"
@@ -665,14 +665,13 @@ Public Class FrmGet
                     If Web_ContentStr = "" Then
                         Call AddItem1("状态", "  >> 获取网页失败[" & WebURLStr & "]")
                         ' Exit For drops the rest of this page's items. The code after the loop
-                        ' then moves to the next page, even though the log says it continues with
-                        ' the next item.
+                        ' then moves to the next page.
                         Exit For
                     End If
                     If InStr(Web_ContentStr, "您访问的商铺不存在") > 0 Then
                         Call AddItem1("状态", "  >> 您访问的商铺不存在 [" & WebURLStr & "]")
                         Call AddItem1("状态", "  >> 继续采集下一个")
-                        Exit For
+                        Continue For
                     End If
 
                     '判断是会员类型
@@ -718,10 +717,9 @@ Public Class FrmGet
                     Email = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Email))
                     SiteUrl = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(SiteUrl))
 
-                    ' At this point WebURLStr is the business-card address, so the replace finds
-                    ' nothing and the fallback site is that whole address.
+                    ' Without a site on the card, the fallback site is the shop's own address.
                     If SiteUrl = "" Then
-                        SiteUrl = Replace(WebURLStr, "/shop/company.html", "")
+                        SiteUrl = Replace(CompanyURLStr, "/shop/company.html", "")
                     End If
                     If T_IFDelAlibabaUrl Then
                         Dim UrlSplit() As String
@@ -990,8 +988,8 @@ Public Class FrmGet
     End Sub
     ''' <summary>
     ''' Same per-item flow as SearchList, over blocks split on "&lt;dd class=""til""&gt;" and http
-    ''' addresses. Here any fetch failure or missing shop ends the whole call rather than moving to
-    ''' a next page.
+    ''' addresses. Here any fetch failure ends the whole call rather than moving to a next page; a
+    ''' missing shop moves on to the next item.
     ''' </summary>
     Private Sub GetInfo(ByVal URL As String)
         On Error Resume Next
@@ -1040,7 +1038,7 @@ Public Class FrmGet
             If InStr(Web_Content, "您访问的商铺不存在") > 0 Then
                 Call AddItem1("状态", "  >> 您访问的商铺不存在 [" & CardURL & "]")
                 Call AddItem1("状态", "  >> 继续采集下一个")
-                Exit Sub
+                Continue For
             End If
 
             If InStr(Web_Content, "华夏邓白氏") > 0 Or InStr(Web_Content, "资质认证") > 0 Then
@@ -1553,8 +1551,8 @@ Public Class FrmGet
             Brand = replaceStr(Brand)
             Markets = replaceStr(Markets)
             Certification = replaceStr(Certification)
+            Dim cn As New System.Data.OleDb.OleDbConnection(strConTask)
             Try
-                Dim cn As New System.Data.OleDb.OleDbConnection(strConTask)
                 cn.Open()
 
                 Dim M_StrSQL As String
@@ -1583,6 +1581,7 @@ Public Class FrmGet
             Catch ex As Exception
                 ' A failed insert is only logged; the record stays in the grid and progress has
                 ' already moved past it.
+                cn.Dispose()
                 Call AddItem1("出错", ">> 保存到数据库 >> 失败！" & AlibabaID & " 出错原因：" & vbCrLf & vbCrLf & "－－－－－－－－－－－－－－" & ex.Message & vbCrLf & vbCrLf & "－－－－－－－－－－－－－－")
             End Try
         Else

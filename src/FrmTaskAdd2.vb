@@ -18,15 +18,17 @@ Public Class FrmTaskAdd2
         TaskFilePath = Application.StartupPath & "\Task\" & Me.ItemTitle.Text & ".xml"
         AccessPath = Application.StartupPath & "\Data\" & Me.ItemTitle.Text & ".mdb"
 
-        ' Dir returns an empty string when no file matches, so only an existing task asks first.
-        If Dir(TaskFilePath, FileAttribute.Normal) <> "" Then
-            If MessageBox.Show("此任务已存在,确定将覆盖原任务!", "警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) <> Windows.Forms.DialogResult.OK Then
-                Exit Sub
-            End If
-        End If
-
         ' Any failure here, such as a title a file name cannot hold, shows the same name warning.
         Try
+            ' Dir returns an empty string when no file matches, so only an existing task asks first.
+            If Dir(TaskFilePath, FileAttribute.Normal) <> "" Then
+                If MessageBox.Show("此任务已存在,确定将覆盖原任务!", "警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) <> Windows.Forms.DialogResult.OK Then
+                    Exit Sub
+                End If
+            End If
+
+            ' The database is copied first, so a failed copy leaves no task file behind.
+            FileCopy(Application.StartupPath & "\Mode.mdb", AccessPath)
             Dim writer As System.Xml.XmlTextWriter = Nothing
             writer = New System.Xml.XmlTextWriter(TaskFilePath, Nothing)
             writer.Formatting = System.Xml.Formatting.Indented
@@ -62,7 +64,6 @@ Public Class FrmTaskAdd2
 
             FrmSetup.ListFiles(Application.StartupPath & "\Task\")
             Me.Close()
-            FileCopy(Application.StartupPath & "\Mode.mdb", AccessPath)
         Catch ex As Exception
             MessageBox.Show("任务名称出错，只要中英文或数字！", "警告", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Exit Sub

@@ -39,11 +39,11 @@ Public Class SumGetCls
         ' The timeout is in milliseconds; the default 120000 is two minutes.
         httpreq.Timeout = Timeouts
         httpres = httpreq.GetResponse()
-        ' This match is case-sensitive. "gb2312" and every unknown value decode with the system
-        ' ANSI code page.
+        ' This match is case-sensitive. "gb2312" decodes as GB2312, and every unknown value with
+        ' the system ANSI code page.
         Select Case EncodingStr
             Case "gb2312"
-                sr = New StreamReader(httpres.GetResponseStream, System.Text.Encoding.Default)
+                sr = New StreamReader(httpres.GetResponseStream, System.Text.Encoding.GetEncoding("GB2312"))
             Case "utf8"
                 sr = New StreamReader(httpres.GetResponseStream, System.Text.Encoding.UTF8)
             Case Else
@@ -143,7 +143,7 @@ Public Class SumGetCls
                     Case 8
                         GetConStr = Microsoft.VisualBasic.Left(str, InStr(LCase(str), LCase(start)) - 1)
                     Case 9
-                        GetConStr = Microsoft.VisualBasic.Right(str, Len(str) - InStrRev(LCase(str), LCase(last)))
+                        GetConStr = Microsoft.VisualBasic.Right(str, Len(str) - InStrRev(LCase(str), LCase(last)) - Len(last) + 1)
                     Case Else
                         Return ""
                 End Select
@@ -160,7 +160,7 @@ neatCode:
 
     ''' <summary>
     ''' Accepts digits with at most one "." and one "-", where "-" may only come first. "-3.5" and
-    ''' ".5" pass; "1.2.3", "1-2", "5." and "" fail.
+    ''' ".5" pass; "1.2.3", "1-2", "5.", "-" and "" fail.
     ''' </summary>
     Public Function IsNumber(ByVal strNumber As String) As Boolean
         On Error Resume Next
@@ -180,7 +180,7 @@ neatCode:
         End If
 
         myReg2 = New Regex("^([-]|[.]|[-.]|[0-9])[0-9]*[.]*[0-9]+$", RegexOptions.IgnoreCase)
-        myReg3 = New Regex("^([-]|[0-9])[0-9]*$", RegexOptions.IgnoreCase)
+        myReg3 = New Regex("^[-]?[0-9]+$", RegexOptions.IgnoreCase)
         myReg = New Regex("(" + myReg2.ToString + ")|(" + myReg3.ToString + ")", RegexOptions.IgnoreCase)
         If myReg.IsMatch(strNumber) Then
             Return True
@@ -339,14 +339,16 @@ neatCode:
             Dim repage As String = HtmlCode
             Dim basehrefStr As String = ""
 
-            ' The base href is read from lowercased HTML, so its text is lowercase.
-            basehrefStr = GetContent(HtmlCode.ToLower(), "<base href=""", """", 0)
+            ' The base href is found without regard to case and kept as written.
+            basehrefStr = GetContent(HtmlCode, "<base href=""", """", 0)
             If basehrefStr = "" Then
-                basehrefStr = GetContent(HtmlCode.ToLower(), "<base href='", "'", 0)
+                basehrefStr = GetContent(HtmlCode, "<base href='", "'", 0)
             End If
-            Dim repeaturls As String = ""
+            ' Each collected address stands between line feeds; the empty address counts as
+            ' collected from the start, so it is never stored.
+            Dim repeaturls As String = vbLf & vbLf
             Dim ExtendsName, nCss, reUrl As String
-            Dim rgFriendList As String = "<[A|a]\s+[^>]*[h|H)(r|R)(e|E)(f|F]=['""]{0,1}(?<url>[^""'<>]*)['""]{0,1}(|\s+[^>]*)>"
+            Dim rgFriendList As String = "<[A|a]\s+[^>]*(h|H)(r|R)(e|E)(f|F)=['""]{0,1}(?<url>[^""'<>]*)['""]{0,1}(|\s+[^>]*)>"
 
             For Each mchref As Match In Regex.Matches(repage, rgFriendList)
                 nCss = mchref.Value
@@ -378,21 +380,21 @@ neatCode:
                         If InStr(ExtendsList, ExtendsName) = 0 Then
                             If basehrefStr = "" Then
                                 reUrl = FormatUrl(reUrl, PageUrl)
-                            Else
-                                ' With a base href, the link text is appended to it as written,
-                                ' without FormatUrl.
+                            ElseIf InStr(reUrl, "://") = 0 Then
+                                ' With a base href, a link without a scheme is appended to it as
+                                ' written, without FormatUrl; a full address stays as it is.
                                 reUrl = basehrefStr & reUrl
                             End If
                             If FlagStr <> Nothing Then
                                 If InStr(reUrl, FlagStr) > 0 Then
-                                    If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                        repeaturls = repeaturls + reUrl.ToLower()
+                                    If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                        repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                         sUrls.Add(reUrl, reUrl)
                                     End If
                                 End If
                             Else
-                                If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                    repeaturls = repeaturls + reUrl.ToLower()
+                                If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                    repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                     sUrls.Add(reUrl, reUrl)
                                 End If
                             End If
@@ -401,19 +403,19 @@ neatCode:
                         ' A link with no "." anywhere skips the extension filter.
                         If basehrefStr = "" Then
                             reUrl = FormatUrl(reUrl, PageUrl)
-                        Else
+                        ElseIf InStr(reUrl, "://") = 0 Then
                             reUrl = basehrefStr & reUrl
                         End If
                         If FlagStr <> Nothing Then
                             If InStr(reUrl, FlagStr) > 0 Then
-                                If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                    repeaturls = repeaturls + reUrl.ToLower()
+                                If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                    repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                     sUrls.Add(reUrl, reUrl)
                                 End If
                             End If
                         Else
-                            If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                repeaturls = repeaturls + reUrl.ToLower()
+                            If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                 sUrls.Add(reUrl, reUrl)
                             End If
                         End If
@@ -435,8 +437,10 @@ neatCode:
         If HtmlCode <> "" Then
 
             Dim repage As String = Replace(HtmlCode, "title=", "")
-            Dim repeaturls As String = ""
-            Dim rgFriendList As String = "<[A|a]\s+[^>]*[h|H)(r|R)(e|E)(f|F]=['""]{0,1}(?<url>[^""'<>]*)['""]{0,1}(|\s+[^>]*)>(?:(?:<[^<>]+>)*(?<title>[^<>]*)(?:<[^<>]+>)*)</[a|A]>"
+            ' Each collected address stands between line feeds; the empty address counts as
+            ' collected from the start, so it is never stored.
+            Dim repeaturls As String = vbLf & vbLf
+            Dim rgFriendList As String = "<[A|a]\s+[^>]*(h|H)(r|R)(e|E)(f|F)=['""]{0,1}(?<url>[^""'<>]*)['""]{0,1}(|\s+[^>]*)>(?:(?:<[^<>]+>)*(?<title>[^<>]*)(?:<[^<>]+>)*)</[a|A]>"
 
             Dim ExtendsName As String
             Dim ExtendsList As String
@@ -453,14 +457,14 @@ neatCode:
                             reUrl = FormatUrl(reUrl, PageUrl)
                             If FlagStr <> Nothing Then
                                 If InStr(reUrl, FlagStr) > 0 Then
-                                    If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                        repeaturls = repeaturls + reUrl.ToLower()
+                                    If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                        repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                         sUrls.Add(reUrl, titleStr)
                                     End If
                                 End If
                             Else
-                                If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                    repeaturls = repeaturls + reUrl.ToLower()
+                                If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                    repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                     sUrls.Add(reUrl, titleStr)
                                 End If
                             End If
@@ -470,14 +474,14 @@ neatCode:
                         reUrl = FormatUrl(reUrl, PageUrl)
                         If FlagStr <> Nothing Then
                             If InStr(reUrl, FlagStr) > 0 Then
-                                If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                    repeaturls = repeaturls + reUrl.ToLower()
+                                If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                    repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                     sUrls.Add(reUrl, titleStr)
                                 End If
                             End If
                         Else
-                            If InStr(repeaturls, reUrl.ToLower()) = 0 Then
-                                repeaturls = repeaturls + reUrl.ToLower()
+                            If InStr(repeaturls, vbLf & reUrl.ToLower() & vbLf) = 0 Then
+                                repeaturls = repeaturls + reUrl.ToLower() & vbLf
                                 sUrls.Add(reUrl, titleStr)
                             End If
                         End If
@@ -506,7 +510,7 @@ neatCode:
         ' "$False$" is the internal marker for an unresolvable URL; the caller receives ""
         ' instead.
         If PrimitiveUrl = "" Or TmpPageUrl = "" Or PrimitiveUrl = "$False$" Or TmpPageUrl = "$False$" Then
-            getUrl = "$False$"
+            getUrl = ""
             Return getUrl
         End If
         PrimitiveUrl = Replace(PrimitiveUrl, "https://", "http://")
@@ -514,7 +518,7 @@ neatCode:
         If LCase(Left(PrimitiveUrl, 2)) = "//" Then
             PrimitiveUrl = "http:" & PrimitiveUrl
         End If
-        If LCase(Left(TmpPageUrl, 7)) <> "http://" Then
+        If LCase(Left(TmpPageUrl, 7)) <> "http://" And LCase(Left(TmpPageUrl, 8)) <> "https://" Then
             TmpPageUrl = "http://" & TmpPageUrl
         End If
         TmpPageUrl = Replace(TmpPageUrl, "\", "/")
@@ -639,7 +643,7 @@ neatCode:
         Dim mc As Match
         Dim HostUrl As String = ""
         Dim RedomainName As String = "com.tw|com.hk|com.ru|net.tw|net.hk|net.ru|info|com.cn|net.cn|org.cn|gov.cn|mobi|name|sh|ac|la|travel|tm|us|cc|tv|jobs|asia|hn|lc|hk|bz|com.hk|ws|tel|io|tw|ac.cn|bj.cn|sh.cn|tj.cn|cq.cn|he.cn|sx.cn|nm.cn|ln.cn|jl.cn|hl.cn|js.cn|zj.cn|ah.cn|fj.cn|jx.cn|sd.cn|ha.cn|hb.cn|hn.cn|gd.cn|gx.cn|hi.cn|sc.cn|gz.cn|yn.cn|xz.cn|sn.cn|gs.cn|qh.cn|nx.cn|xj.cn|tw.cn|hk.cn|mo.cn|org.hk|is|edu|mil|au|jp|int|kr|de|vc|ag|in|me|edu.cn|co.kr|gd|vg|co.uk|be|sg|it|ro|com.mo|com|net|org|gov|biz|cn|网络|公司|中国"
-        myReg = New Regex("^(\w*://)?\w*\.?(\w*\.(" + RedomainName + ")).*$")
+        myReg = New Regex("^(\w*://)?(?:[\w-]*\.)*?([\w-]*\.(" + RedomainName + "))(?![\w.-]).*$")
         mc = myReg.Match(Url.ToLower())
         HostUrl = mc.Groups(2).ToString()
         Return HostUrl
@@ -655,8 +659,8 @@ neatCode:
         For Each m As Match In Regex.Matches(HtmlCode, myReg)
             Dim e As String = (m.Value)
             e = DELChinese(e).ToLower()
-            ' The duplicate check is a substring search, made before the "#" replacement.
-            If InStr(sEmail, e) <= 0 Then
+            ' The duplicate check compares whole lines, before the "#" replacement.
+            If InStr(vbCrLf & sEmail, vbCrLf & e & vbCrLf) <= 0 Then
                 e = Replace(e, "#", "@")
 
                 If InStr(e, "@") > 0 Then
@@ -713,7 +717,7 @@ neatCode:
         End Select
 
         ' Bytes in the listed ranges pass through as characters, space becomes "+", and any other
-        ' byte becomes "%" plus its hex, such as 200 becoming "%C8". The final ToLower also
+        ' byte becomes "%" plus two hex digits, such as 200 becoming "%C8" and 9 "%09". The final ToLower also
         ' lowercases the letters that passed through.
         For i = 0 To UBound(bs)
             s = bs(i)
@@ -722,7 +726,7 @@ neatCode:
             ElseIf s = 32 Then
                 ReturnStr = ReturnStr & "+"
             Else
-                ReturnStr = ReturnStr & "%" & Hex(s)
+                ReturnStr = ReturnStr & "%" & Right("0" & Hex(s), 2)
             End If
         Next
         Return ReturnStr.ToLower

@@ -9,7 +9,7 @@ Public Class BrowserTests
         Assert.True(WaitFor(Function() Search.WebBrowser1.Document IsNot Nothing))
         Search.Button3.PerformClick()
         Dim Add = Forms.FrmTaskAdd2
-        Assert.Equal("150", Add.AllNum.Text)
+        Assert.Equal("151", Add.AllNum.Text)
         Assert.Equal("7", Add.AllPage.Text)
         Assert.Equal("https://s.hc360.com/company/search.html?kwd=&pnum={page}", Add.SoUrl.Text)
         Assert.Equal("新建任务", Add.ItemTitle.Text)

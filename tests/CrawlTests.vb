@@ -14,7 +14,7 @@ Public Class CrawlTests
     End Function
 
     <Fact>
-    Public Sub ATaskCollectsItsCompaniesAndSkipsAStoredMember()
+    Public Sub ATaskCollectsItsCompaniesAndSkipsAStoredMemberAndAClosedShop()
         UseSite()
         MainWindow()
         Dim TaskPath As String = MakeTask("pumps", "20", "1", SearchUrl("水泵"))
@@ -36,6 +36,14 @@ Public Class CrawlTests
         Assert.Equal({"20", "100%", "1", "21", "2"}, {"FinishNum", "Plan", "PageNum", "InfoNum", "TaskState"}.Select(Function(n) TaskValue(TaskPath, n)).ToArray())
         Assert.Equal("20", TaskItem(TaskPath).SubItems(2).Text)
         Assert.False(MainWindow().TaskHash.ContainsKey(TaskPath))
+        MainWindow().TabPageClose()
+
+        ' The search lists a closed shop (jssb098) before jssb002; the page goes on after it.
+        TaskPath = MakeTask("closedshop", "2", "1", SearchUrl("永海"))
+        Getter = Start(TaskPath)
+        Assert.True(WaitFor(Function() TaskItem(TaskPath).ImageIndex = 2))
+        Assert.Contains("您访问的商铺不存在", Getter.TextBox1.Text)
+        Assert.Equal({"jssb002"}, Members(Getter))
         MainWindow().TabPageClose()
     End Sub
 

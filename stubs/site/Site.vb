@@ -5,6 +5,8 @@
 '   s.hc360.com/company/search.html?kwd=..&pnum=..   the companies whose name or search words hold
 '                                                     kwd, 24 to a page
 '   <member id>.b2b.hc360.com/pubinfo/businesscard.html, shop/company.html, shop/show.html
+' A company without a contact has closed its shop: the search still lists it, its pages say the
+' shop does not exist.
 ' After VerifyAfter list-page requests without the cookie that the verification page sets, list
 ' pages answer with the verification page.
 ' Usage: mono Site.exe port companies.txt site.pfx [VerifyAfter]
@@ -128,7 +130,7 @@ Module Site
                 Html = SearchPage(Address)
             End If
         ElseIf Member <> "" Then
-            Dim Company As String() = Companies.FirstOrDefault(Function(c) c(F.Id) = Member)
+            Dim Company As String() = Companies.FirstOrDefault(Function(c) c(F.Id) = Member AndAlso c(F.Contact) <> "")
             Select Case Address.AbsolutePath
                 Case "/pubinfo/businesscard.html", "/shop/company.html", "/shop/show.html", "/"
                     If Company Is Nothing Then
