@@ -717,8 +717,8 @@ neatCode:
         End Select
 
         ' Bytes in the listed ranges pass through as characters, space becomes "+", and any other
-        ' byte becomes "%" plus two hex digits, such as 200 becoming "%C8" and 9 "%09". The final ToLower also
-        ' lowercases the letters that passed through.
+        ' byte becomes "%" plus two hex digits, such as 200 becoming "%C8" and 9 "%09". The final
+        ' ToLower also lowercases the letters that passed through.
         For i = 0 To UBound(bs)
             s = bs(i)
             If (s >= 45 And s <= 58) Or (s >= 65 And s <= 90) Or (s >= 97 And s <= 122) Or s = 63 Or s = 38 Or s = 37 Or s = 61 Then
