@@ -82,6 +82,9 @@ Public Class CrawlTests
             Assert.True(WaitFor(Function() TaskItem(TaskPath).ImageIndex = 3))
             Assert.Contains("连续访问10页,获取不到内容而停止", Getter.TextBox1.Text)
             Assert.False(MainWindow().TaskHash.ContainsKey(TaskPath))
+            ' TimerState reads state 2 and ends the worker.
+            Assert.True(WorkerEnds(Getter))
+            MainWindow().TabPageClose()
         Finally
             UseSite()
         End Try

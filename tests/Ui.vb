@@ -107,6 +107,12 @@ Module Ui
         Return Db
     End Function
 
+    ' Pumps the window messages until the FrmGet's worker thread has ended; False when the time runs out.
+    Public Function WorkerEnds(ByVal Getter As Global.GetHc360.FrmGet) As Boolean
+        Dim Worker = CType(Getter.GetType().GetField("t", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Getter), Threading.Thread)
+        Return WaitFor(Function() Not Worker.IsAlive)
+    End Function
+
     ' The member ids in a FrmGet's grid, leaving out the grid's empty new-row line.
     Public Function Members(ByVal Getter As Global.GetHc360.FrmGet) As String()
         Return Getter.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(2).Value)).ToArray()
