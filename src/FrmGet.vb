@@ -1,7 +1,5 @@
 Imports System.Xml
 Imports System.IO
-Imports Microsoft.Office.Interop
-Imports System.Runtime.InteropServices
 
 
 ''' <summary>
