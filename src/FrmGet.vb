@@ -193,8 +193,6 @@ Public Class FrmGet
                     ' profile fields. The order must match the columns built in LoadDataGridView.
                     MySplit = Split(Str2, "||")
                     If XML_IfGetCompanyInfo Then
-                        Dim i As Integer
-                        i = UBound(MySplit)
                         Me.DataGridView1.Rows.Add(GetInfoNum, _
                                               MySplit(0), MySplit(1), MySplit(2), MySplit(3), MySplit(4), MySplit(5), _
                                               MySplit(6), MySplit(7), MySplit(8), MySplit(9), MySplit(10), MySplit(11), _
@@ -202,8 +200,6 @@ Public Class FrmGet
                                               MySplit(18), MySplit(19), MySplit(20), MySplit(21), MySplit(22), MySplit(23), _
                                                MySplit(24), MySplit(25), MySplit(26), MySplit(27), MySplit(28))
                     Else
-                        Dim i As Integer
-                        i = 13
                         Me.DataGridView1.Rows.Add(GetInfoNum, _
                                               MySplit(0), MySplit(1), MySplit(2), MySplit(3), MySplit(4), MySplit(5), _
                                               MySplit(6), MySplit(7), MySplit(8), MySplit(9), MySplit(10), MySplit(11), _
@@ -442,7 +438,6 @@ Public Class FrmGet
         tblDat = New System.Data.OleDb.OleDbDataAdapter(strSql, cl)
         Dim ds As New DataSet
         tblDat.Fill(ds, "DataList")
-        myDataTable = New DataTable
         myDataTable = ds.Tables("DataList")
         myDataView = New DataView
         myDataView.Table = myDataTable
@@ -451,7 +446,6 @@ Public Class FrmGet
         ' give m 249 and "共有数据 250 条".
         m = myDataView.Count - 1
         For i = 0 To m
-            r = ""
             ' Field 0 is the 0-based index, which AddData does not display.
             r = CStr(i)
             For iq = 1 To myDataView.Table.Columns.Count - 1
@@ -649,8 +643,8 @@ Public Class FrmGet
                     '商店网址
                     WebURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/shop/company.html"
                     Call AddItem1("状态", Now() & " 开始采集第" & PageID & "页/" & m & "." & i & "条数据，网址：" & WebURLStr)
-                    Dim strOutput, Web_ContentStr, VIPLEVEL As String
-                    Dim CompanyName, LinkMan, Duty, MemberType, CampanyBeijing, Mobile, Fax, Phone, Address, Telent, QQ_APP, Email, PostCode, SiteUrl As String
+                    Dim strOutput, Web_ContentStr As String
+                    Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, Email, SiteUrl As String
                     WebURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/pubinfo/businesscard.html"
                     Web_ContentStr = GetHtmlCode.GetHtmlCode(WebURLStr, "gb2312", "", "")
                     ' An empty first fetch is retried once with GetPageCode, using the proxy
@@ -1009,11 +1003,10 @@ Public Class FrmGet
         '将要分割的部分存入数组中
         Dim MySplit() As String
         Dim i, m As Integer
-        i = 1
         MySplit = Split(PageSource, "<dd class=""til"">")
         'UBound 返回指定数组的最大可用下标 分割后数组的大小 若索引值不为1则没有搜索到
         m = UBound(MySplit) '最大数量
-        Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, Telent, QQ_APP, Email, PostCode, WebURL As String
+        Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, Email, WebURL As String
         Dim DataListIDStr As String
         Dim CardURL, ShowURL As String
         For i = 1 To m
@@ -1466,25 +1459,17 @@ Public Class FrmGet
         cn.Open()
 
         Dim sql As String
-        Dim OccurNum As Integer
         ' OleDb binds "?" by position; the parameter name has no effect.
         sql = "select * from [DataList] where AlibabaID = ?"
         Dim cmd As New System.Data.OleDb.OleDbCommand(sql, cn)
         cmd.Parameters.AddWithValue("@AlibabaID", AlibabaID)
         Dim xs As Object
         xs = cmd.ExecuteScalar()
-        OccurNum = 0
-        If xs Is Nothing Then
-            OccurNum = 0
-        Else
-            OccurNum = 1
-        End If
 
         cn.Close()
         cn.Dispose()
 
-        If OccurNum = 0 Then Return True '如果等于0则为没存过
-        Return False
+        Return xs Is Nothing '没有则为没存过
     End Function
     ''' <summary>
     ''' Inserts only in registered builds. Otherwise it logs to the error box and stores nothing,
@@ -1572,7 +1557,6 @@ Public Class FrmGet
                 Next
                 M_cmd.ExecuteNonQuery()
                 M_cmd.Dispose()
-                M_StrSQL = Nothing
                 cn.Close()
                 cn.Dispose()
                 Call AddItem1("状态", ">> 保存到数据库 >> 成功!")
@@ -1595,9 +1579,7 @@ Public Class FrmGet
         On Error Resume Next
         If Str Is Nothing Then replaceStr = "" : Exit Function
         If Str = "" Then replaceStr = "" : Exit Function
-        Dim GetStr As String
-        GetStr = Str.Trim
-        replaceStr = GetStr
+        replaceStr = Str.Trim
     End Function
 
 
@@ -1680,12 +1662,11 @@ Public Class FrmGet
         saveFileDialog1.CreatePrompt = True
         Dim myStream As Stream
         myStream = saveFileDialog1.OpenFile()
-        Dim sw As New StreamWriter(myStream, System.Text.Encoding.GetEncoding(0))
+        Dim sw As New StreamWriter(myStream, System.Text.Encoding.Default)
         Dim tStr As String
         tStr = ""
         Dim r, c As Integer
         Dim j As Integer
-        Dim i As Integer
 
         For j = 0 To DataGridView1.ColumnCount - 1         '列数
             If j > 0 Then tStr = tStr & ControlChars.Tab
@@ -1729,7 +1710,6 @@ Public Class FrmGet
         tStr = ""
         Dim r, c As Integer
         Dim j As Integer
-        Dim i As Integer
 
         For j = 0 To DataGridView1.ColumnCount - 1         '列数
             If j > 0 Then tStr = tStr & ControlChars.Tab
