@@ -151,10 +151,7 @@ Public Class SumGetCls
                 Return ""
 
             End If
-            GoTo neatCode
         End If
-neatCode:
-        GetConStr = GetConStr
         Return GetConStr
     End Function
 
@@ -223,7 +220,7 @@ neatCode:
 
     Public Function DELHtml(ByVal HtmlCode As String) As String
         On Error Resume Next
-        Dim num, num2 As String
+        Dim num, num2 As Integer
         ' Scripts go first so that "<" and ">" inside script code cannot pair up as a tag.
         Dim str As String = DelScript(HtmlCode)
         num2 = InStr(str, "<")
@@ -231,7 +228,7 @@ neatCode:
         ' Removes the first "<...>" span and every other copy of the same text. Stops when either
         ' bracket is absent or the first ">" lies before the first "<".
         Do While ((num2 > 0) And (num > 0)) And ((num - num2) > 0)
-            str = Replace(str, Mid(str, CInt(num2), CInt(num - num2 + 1)), "")
+            str = Replace(str, Mid(str, num2, num - num2 + 1), "")
             num2 = InStr(str, "<")
             num = InStr(str, ">")
         Loop
@@ -353,8 +350,6 @@ neatCode:
             For Each mchref As Match In Regex.Matches(repage, rgFriendList)
                 nCss = mchref.Value
 
-                reUrl = Replace(nCss, "Href", "href")
-                reUrl = Replace(reUrl, "HREF", "href")
                 ' The href is tried in order: double-quoted, single-quoted, up to ">", then up to
                 ' a space.
                 reUrl = GetContent(nCss, "href=""", """", 0)
