@@ -33,7 +33,6 @@ Public Class FrmTask
         ' local page never starts it.
         GetTrue = True
         n = 0
-        Dim k As String = WebBrowser1.Document.Body.OuterHtml
         Dim ff As String = WebBrowser1.Document.InvokeScript("GetVerify", New Object() {"form"})
         If ff = "" Then
             MessageBox.Show("请输入关键词!", "提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

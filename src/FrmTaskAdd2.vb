@@ -29,8 +29,7 @@ Public Class FrmTaskAdd2
 
             ' The database is copied first, so a failed copy leaves no task file behind.
             FileCopy(Application.StartupPath & "\Mode.mdb", AccessPath)
-            Dim writer As System.Xml.XmlTextWriter = Nothing
-            writer = New System.Xml.XmlTextWriter(TaskFilePath, Nothing)
+            Dim writer As New System.Xml.XmlTextWriter(TaskFilePath, Nothing)
             writer.Formatting = System.Xml.Formatting.Indented
             writer.WriteStartDocument()
             writer.WriteComment("慧聪网会员信息采集软件任务属性,下载地址：Http://www.DalvaBex.com")
@@ -55,12 +54,6 @@ Public Class FrmTaskAdd2
             writer.WriteEndDocument()
             writer.Flush()
             writer.Close()
-            Dim ifcompany As String
-            If Me.IfGetCompanyInfo.Checked = True Then
-                ifcompany = "是"
-            Else
-                ifcompany = "否"
-            End If
 
             FrmSetup.ListFiles(Application.StartupPath & "\Task\")
             Me.Close()
