@@ -171,9 +171,9 @@ Module Mod_Main
             TT_DateTime_Day = Doc.SelectSingleNode("Root/DateTime_Day").InnerText '定时运行时间
             ' Text such as "7" becomes 7. A value outside the Short range throws, which skips the
             ' remaining fields and the task list.
-            TT_DateTime_Hours = CShort(CInt(Doc.SelectSingleNode("Root/DateTime_Hours").InnerText))
-            TT_DateTime_Minutes = CShort(CInt(Doc.SelectSingleNode("Root/DateTime_Minutes").InnerText))
-            TT_DateTime_Seconds = CShort(CInt(Doc.SelectSingleNode("Root/DateTime_Seconds").InnerText))
+            TT_DateTime_Hours = CShort(Doc.SelectSingleNode("Root/DateTime_Hours").InnerText)
+            TT_DateTime_Minutes = CShort(Doc.SelectSingleNode("Root/DateTime_Minutes").InnerText)
+            TT_DateTime_Seconds = CShort(Doc.SelectSingleNode("Root/DateTime_Seconds").InnerText)
 
             ' This is an empty list, not Nothing, when there are no Task elements.
             TT_InfoList_Xnl = Doc.SelectNodes("Root/Task")
