@@ -14,7 +14,7 @@ Public Class FrmSetup
     Private LastTaskTime As Date
 
     Private Sub FrmSetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        LoadMian()
+        LoadMain()
         DalvaBexTrue = Not CheckHosts()
         ListFiles(Application.StartupPath & "\Task\")
         LastTaskTime = Now

@@ -6,7 +6,7 @@ Public Class FrmTask
     Dim Wtrue As Boolean = True
     Dim pj As New FrmBar2
 
-    Private Sub FrmTaskAdd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmTask_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         WebBrowser1.Navigate(Application.StartupPath & "\hc360.htm")
         ' Dropping index 0 removes the keyword tab, so only TabPage2 stays in the tab control.
         TabControl1.TabPages.RemoveAt(0)

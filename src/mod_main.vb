@@ -72,7 +72,7 @@ Module Mod_Main
 #End Region
 
 #Region "加载参数"
-    Public Sub LoadMian()
+    Public Sub LoadMain()
         ' Errors are ignored so that all three settings loaders still run even if the licence
         ' check fails.
         On Error Resume Next

@@ -13,7 +13,7 @@ Public Class LicenceTests
             For Each Content As String In {"个人版||user||0123456789ABCDEF0123456789ABCDEF", "企业版||user||", "旗舰版||user||0123456789ABCDEF0123456789ABCDEF"}
                 File.WriteAllText(LicensePath, Content, Text.Encoding.Default)
                 Setup.Text = ""
-                LoadMian()
+                LoadMain()
                 Assert.StartsWith("慧聪网会员信息采集软件 [试用版] V", Setup.Text)
                 Assert.False(SoftRegTrue)
             Next
