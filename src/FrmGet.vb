@@ -600,9 +600,9 @@ Public Class FrmGet
         ' The "{page}" placeholder takes the page number; for example, PageID 3 gives "3".
         SearchListURL = Replace(PageUrl, "{page}", PageID)
 
-        Dim GetHtmlCode As New SumGetCls
+        Dim sget As New SumGetCls
         SearchListURL = Replace(SearchListURL, "amp;", "")
-        GetHtmlStr = GetHtmlCode.GetHtmlCode(SearchListURL, "gb2312", aspcookies, SearchListURL)
+        GetHtmlStr = sget.GetHtmlCode(SearchListURL, "gb2312", aspcookies, SearchListURL)
         Call OpenWeb()
         Call AddItem1("状态", Now() & " 采集第" & PageID & " 个列表页：" & SearchListURL)
         ' A verification page stops the task through "无法访问". Exit Sub also ends the recursion, and
@@ -632,12 +632,12 @@ Public Class FrmGet
             If i > 0 Then
                 ' The member ID is taken from the first of three patterns that yields text. An
                 ' item matching none of them is skipped without a fetch.
-                DataListIDStr = GetHtmlCode.GetContent(MySplit(i), "<a data-exposurelog=""", """", 0)
+                DataListIDStr = sget.GetContent(MySplit(i), "<a data-exposurelog=""", """", 0)
                 If DataListIDStr = "" Then
-                    DataListIDStr = GetHtmlCode.GetContent(MySplit(i), "href=""http://", ".b2b.hc360.com", 0)
+                    DataListIDStr = sget.GetContent(MySplit(i), "href=""http://", ".b2b.hc360.com", 0)
                 End If
                 If DataListIDStr = "" Then
-                    DataListIDStr = GetHtmlCode.GetContent(MySplit(i), "href=""https://", ".b2b.hc360.com", 0)
+                    DataListIDStr = sget.GetContent(MySplit(i), "href=""https://", ".b2b.hc360.com", 0)
                 End If
                 If DataListIDStr <> "" Then
                     '商店网址
@@ -646,12 +646,12 @@ Public Class FrmGet
                     Dim strOutput, Web_ContentStr As String
                     Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, Email, SiteUrl As String
                     WebURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/pubinfo/businesscard.html"
-                    Web_ContentStr = GetHtmlCode.GetHtmlCode(WebURLStr, "gb2312", "", "")
+                    Web_ContentStr = sget.GetHtmlCode(WebURLStr, "gb2312", "", "")
                     ' An empty first fetch is retried once with GetPageCode, using the proxy
                     ' settings and HttpTimeout.
                     If Web_ContentStr = "" Then
                         Call AddItem1("状态", "  >> A获取网页失败[" & WebURLStr & "],重试第2次。")
-                        Web_ContentStr = GetHtmlCode.GetPageCode(WebURLStr, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
+                        Web_ContentStr = sget.GetPageCode(WebURLStr, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
                     End If
                     Call OpenWeb()
                     If Web_ContentStr = "" Then
@@ -673,41 +673,41 @@ Public Class FrmGet
                         MemberType = "普通会员"
                     End If
 
-                    CompanyName = GetHtmlCode.GetContent(Web_ContentStr, "<title>", "</title>", 0)
+                    CompanyName = sget.GetContent(Web_ContentStr, "<title>", "</title>", 0)
 
-                    LinkMan = GetHtmlCode.GetContent(Web_ContentStr, "class=""name"">", "</a>", 0)
+                    LinkMan = sget.GetContent(Web_ContentStr, "class=""name"">", "</a>", 0)
 
-                    Duty = GetHtmlCode.GetContent(Web_ContentStr, "<span class=""duty"">", "</span>", 0).Trim
+                    Duty = sget.GetContent(Web_ContentStr, "<span class=""duty"">", "</span>", 0).Trim
 
-                    Mobile = GetHtmlCode.GetContent(Web_ContentStr, "手机：", "<br/>", 0).Trim
+                    Mobile = sget.GetContent(Web_ContentStr, "手机：", "<br/>", 0).Trim
 
-                    Phone = GetHtmlCode.GetContent(Web_ContentStr, "电话：", "<br/>", 0).Trim
+                    Phone = sget.GetContent(Web_ContentStr, "电话：", "<br/>", 0).Trim
 
-                    Fax = GetHtmlCode.GetContent(Web_ContentStr, "传真：", "<br/>", 0).Trim
+                    Fax = sget.GetContent(Web_ContentStr, "传真：", "<br/>", 0).Trim
 
-                    Address = GetHtmlCode.GetContent(Web_ContentStr, "地址：", "<br/>", 0).Trim
-                    Address = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Address))
+                    Address = sget.GetContent(Web_ContentStr, "地址：", "<br/>", 0).Trim
+                    Address = sget.DELSpace(sget.DELHtml(Address))
 
 
-                    SiteUrl = GetHtmlCode.GetContent(Web_ContentStr, "网址：", "</td>", 0)
-                    SiteUrl = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(SiteUrl))
+                    SiteUrl = sget.GetContent(Web_ContentStr, "网址：", "</td>", 0)
+                    SiteUrl = sget.DELSpace(sget.DELHtml(SiteUrl))
 
                     CompanyURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/shop/company.html"
-                    Web_ContentStr = GetHtmlCode.GetHtmlCode(CompanyURLStr, "gb2312", "", "")
+                    Web_ContentStr = sget.GetHtmlCode(CompanyURLStr, "gb2312", "", "")
 
                     ' The text between "uin=" and "&site" of the QQ contact link is kept in Email.
                     ' It is saved into the PostCode field and shown under QQ号码.
-                    Email = GetHtmlCode.GetContent(Web_ContentStr, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0).Trim
+                    Email = sget.GetContent(Web_ContentStr, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0).Trim
 
-                    CompanyName = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyName))
-                    LinkMan = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(LinkMan))
-                    Duty = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Duty))
-                    Mobile = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Mobile))
-                    Phone = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Phone))
-                    Fax = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Fax))
-                    Address = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Address))
-                    Email = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Email))
-                    SiteUrl = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(SiteUrl))
+                    CompanyName = sget.DELSpace(sget.DELHtml(CompanyName))
+                    LinkMan = sget.DELSpace(sget.DELHtml(LinkMan))
+                    Duty = sget.DELSpace(sget.DELHtml(Duty))
+                    Mobile = sget.DELSpace(sget.DELHtml(Mobile))
+                    Phone = sget.DELSpace(sget.DELHtml(Phone))
+                    Fax = sget.DELSpace(sget.DELHtml(Fax))
+                    Address = sget.DELSpace(sget.DELHtml(Address))
+                    Email = sget.DELSpace(sget.DELHtml(Email))
+                    SiteUrl = sget.DELSpace(sget.DELHtml(SiteUrl))
 
                     ' Without a site on the card, the fallback site is the shop's own address.
                     If SiteUrl = "" Then
@@ -724,7 +724,7 @@ Public Class FrmGet
                             If k <> "" Then
                                 k = Replace(k, """", "")
                                 Dim gh As String
-                                gh = GetHtmlCode.GetRegexString(k, "/.*.hc360.com")
+                                gh = sget.GetRegexString(k, "/.*.hc360.com")
                                 If gh = "" Then
                                     Newid = Newid & "http:/" & k.Trim
                                 End If
@@ -745,9 +745,9 @@ Public Class FrmGet
                     ' page is dropped like a failed card fetch.
                     If XML_IfGetCompanyInfo Then '获取展示页
                         ShowURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/shop/show.html"
-                        Web_ContentStr = GetHtmlCode.GetHtmlCode(ShowURLStr, "gb2312", "", "")
+                        Web_ContentStr = sget.GetHtmlCode(ShowURLStr, "gb2312", "", "")
                         If Web_ContentStr = "" Then
-                            Web_ContentStr = GetHtmlCode.GetPageCode(ShowURLStr, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
+                            Web_ContentStr = sget.GetPageCode(ShowURLStr, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
                             If Web_ContentStr = "" Then
                                 Call AddItem1("状态", "  >> 获取企业资料失败[" & ShowURLStr & "]")
                                 Exit For
@@ -756,142 +756,142 @@ Public Class FrmGet
                         End If
 
                         '公司简介
-                        CompanyContext = GetHtmlCode.GetContent(Web_ContentStr, "<!--公司介绍columnbox End-->", "<!--详细信息start-->", 0)
-                        CompanyContext = GetHtmlCode.GetContent(CompanyContext, "<span>", "</span>", 0)
+                        CompanyContext = sget.GetContent(Web_ContentStr, "<!--公司介绍columnbox End-->", "<!--详细信息start-->", 0)
+                        CompanyContext = sget.GetContent(CompanyContext, "<span>", "</span>", 0)
                         If CompanyContext = "" Then
-                            CompanyContext = GetHtmlCode.GetContent(Web_ContentStr, "<p style=""font-size:16px"">", "</p>", 0)
+                            CompanyContext = sget.GetContent(Web_ContentStr, "<p style=""font-size:16px"">", "</p>", 0)
                         End If
                         If CompanyContext = "" Then
-                            CompanyContext = GetHtmlCode.GetContent(Web_ContentStr, "<div class=""conpanyBox"">", "</div>", 0)
+                            CompanyContext = sget.GetContent(Web_ContentStr, "<div class=""conpanyBox"">", "</div>", 0)
                         End If
                         If CompanyContext = "" Then
-                            CompanyContext = GetHtmlCode.GetContent(Web_ContentStr, "<div class=""introFont"">", "</div>", 0)
+                            CompanyContext = sget.GetContent(Web_ContentStr, "<div class=""introFont"">", "</div>", 0)
                         End If
                         ' Each profile field tries its label with a full-width colon in a th cell,
                         ' then an ASCII colon, then the label in a td cell. The first non-empty
                         ' match wins, and some fields try fewer variants.
-                        Product = GetHtmlCode.GetContent(Web_ContentStr, "主营产品或服务：</th>", "</td>", 0)
+                        Product = sget.GetContent(Web_ContentStr, "主营产品或服务：</th>", "</td>", 0)
                         If Product = "" Then
-                            Product = GetHtmlCode.GetContent(Web_ContentStr, "主营产品或服务:</th>", "</td>", 0)
+                            Product = sget.GetContent(Web_ContentStr, "主营产品或服务:</th>", "</td>", 0)
                         End If
                         If Product = "" Then
-                            Product = GetHtmlCode.GetContent(Web_ContentStr, "主营产品或服务：</td>", "</td>", 0)
+                            Product = sget.GetContent(Web_ContentStr, "主营产品或服务：</td>", "</td>", 0)
                         End If
-                        Industry = GetHtmlCode.GetContent(Web_ContentStr, "主营行业：</th>", "</td>", 0)
+                        Industry = sget.GetContent(Web_ContentStr, "主营行业：</th>", "</td>", 0)
                         If Industry = "" Then
-                            Industry = GetHtmlCode.GetContent(Web_ContentStr, "主营行业:</th>", "</td>", 0)
+                            Industry = sget.GetContent(Web_ContentStr, "主营行业:</th>", "</td>", 0)
                         End If
                         If Industry = "" Then
-                            Industry = GetHtmlCode.GetContent(Web_ContentStr, "主营行业：</td>", "</td>", 0)
+                            Industry = sget.GetContent(Web_ContentStr, "主营行业：</td>", "</td>", 0)
                         End If
-                        CompanyType = GetHtmlCode.GetContent(Web_ContentStr, "企业类型：</th>", "</td>", 0)
+                        CompanyType = sget.GetContent(Web_ContentStr, "企业类型：</th>", "</td>", 0)
                         If CompanyType = "" Then
-                            CompanyType = GetHtmlCode.GetContent(Web_ContentStr, "企业类型：</td>", "</td>", 0)
+                            CompanyType = sget.GetContent(Web_ContentStr, "企业类型：</td>", "</td>", 0)
                         End If
-                        CompanyMode = GetHtmlCode.GetContent(Web_ContentStr, "经营模式：</th>", "</td>", 0)
+                        CompanyMode = sget.GetContent(Web_ContentStr, "经营模式：</th>", "</td>", 0)
                         If CompanyMode = "" Then
-                            CompanyMode = GetHtmlCode.GetContent(Web_ContentStr, "经营模式：</td>", "</td>", 0)
+                            CompanyMode = sget.GetContent(Web_ContentStr, "经营模式：</td>", "</td>", 0)
                         End If
-                        RegCapital = GetHtmlCode.GetContent(Web_ContentStr, "注册资本：</th>", "</td>", 0)
+                        RegCapital = sget.GetContent(Web_ContentStr, "注册资本：</th>", "</td>", 0)
                         If RegCapital = "" Then
-                            RegCapital = GetHtmlCode.GetContent(Web_ContentStr, "注册资本:</th>", "</td>", 0)
+                            RegCapital = sget.GetContent(Web_ContentStr, "注册资本:</th>", "</td>", 0)
                         End If
                         If RegCapital = "" Then
-                            RegCapital = GetHtmlCode.GetContent(Web_ContentStr, "注册资本：</td>", "</td>", 0)
+                            RegCapital = sget.GetContent(Web_ContentStr, "注册资本：</td>", "</td>", 0)
                             If RegCapital = "" Then
-                                RegCapital = GetHtmlCode.GetContent(Web_ContentStr, "注册资本:</td>", "</td>", 0)
+                                RegCapital = sget.GetContent(Web_ContentStr, "注册资本:</td>", "</td>", 0)
                             End If
                         End If
-                        RegAddress = GetHtmlCode.GetContent(Web_ContentStr, "注册地址：</th>", "</td>", 0)
+                        RegAddress = sget.GetContent(Web_ContentStr, "注册地址：</th>", "</td>", 0)
                         If RegAddress = "" Then
-                            RegAddress = GetHtmlCode.GetContent(Web_ContentStr, "注册地址:</th>", "</td>", 0)
+                            RegAddress = sget.GetContent(Web_ContentStr, "注册地址:</th>", "</td>", 0)
                         End If
                         If RegAddress = "" Then
-                            RegAddress = GetHtmlCode.GetContent(Web_ContentStr, "注册地址：</td>", "</td>", 0)
+                            RegAddress = sget.GetContent(Web_ContentStr, "注册地址：</td>", "</td>", 0)
                         End If
-                        Employee = GetHtmlCode.GetContent(Web_ContentStr, "员工人数：</th>", "</td>", 0)
+                        Employee = sget.GetContent(Web_ContentStr, "员工人数：</th>", "</td>", 0)
                         If Employee = "" Then
-                            Employee = GetHtmlCode.GetContent(Web_ContentStr, "员工人数:</th>", "</td>", 0)
+                            Employee = sget.GetContent(Web_ContentStr, "员工人数:</th>", "</td>", 0)
                         End If
                         If Employee = "" Then
-                            Employee = GetHtmlCode.GetContent(Web_ContentStr, "员工人数：</td>", "</td>", 0)
+                            Employee = sget.GetContent(Web_ContentStr, "员工人数：</td>", "</td>", 0)
                         End If
-                        RegDate = GetHtmlCode.GetContent(Web_ContentStr, "公司成立时间：</th>", "</td>", 0)
+                        RegDate = sget.GetContent(Web_ContentStr, "公司成立时间：</th>", "</td>", 0)
                         If RegDate = "" Then
-                            RegDate = GetHtmlCode.GetContent(Web_ContentStr, "公司成立时间：</td>", "</td>", 0)
+                            RegDate = sget.GetContent(Web_ContentStr, "公司成立时间：</td>", "</td>", 0)
                         End If
-                        Corporation = GetHtmlCode.GetContent(Web_ContentStr, "法定代表人/负责人：</th>", "</td>", 0)
+                        Corporation = sget.GetContent(Web_ContentStr, "法定代表人/负责人：</th>", "</td>", 0)
                         If Corporation = "" Then
-                            Corporation = GetHtmlCode.GetContent(Web_ContentStr, "法定代表人/负责人：</td>", "</td>", 0)
+                            Corporation = sget.GetContent(Web_ContentStr, "法定代表人/负责人：</td>", "</td>", 0)
                         End If
-                        MostlyClient = GetHtmlCode.GetContent(Web_ContentStr, "主要客户群：</th>", "</td>", 0)
+                        MostlyClient = sget.GetContent(Web_ContentStr, "主要客户群：</th>", "</td>", 0)
                         If MostlyClient = "" Then
-                            MostlyClient = GetHtmlCode.GetContent(Web_ContentStr, "主要客户群:</td>", "</td>", 0)
+                            MostlyClient = sget.GetContent(Web_ContentStr, "主要客户群:</td>", "</td>", 0)
                         End If
-                        Turnover = GetHtmlCode.GetContent(Web_ContentStr, "年营业额：</th>", "</td>", 0)
+                        Turnover = sget.GetContent(Web_ContentStr, "年营业额：</th>", "</td>", 0)
                         If Turnover = "" Then
-                            Turnover = GetHtmlCode.GetContent(Web_ContentStr, "年营业额:</th>", "</td>", 0)
+                            Turnover = sget.GetContent(Web_ContentStr, "年营业额:</th>", "</td>", 0)
                         End If
                         If Turnover = "" Then
-                            Turnover = GetHtmlCode.GetContent(Web_ContentStr, "年营业额：</td>", "</td>", 0)
+                            Turnover = sget.GetContent(Web_ContentStr, "年营业额：</td>", "</td>", 0)
                             If Turnover = "" Then
-                                Turnover = GetHtmlCode.GetContent(Web_ContentStr, "年营业额:</td>", "</td>", 0)
+                                Turnover = sget.GetContent(Web_ContentStr, "年营业额:</td>", "</td>", 0)
                             End If
                         End If
-                        DealAddress = GetHtmlCode.GetContent(Web_ContentStr, "管理体系认证：</th>", "</td>", 0)
+                        DealAddress = sget.GetContent(Web_ContentStr, "管理体系认证：</th>", "</td>", 0)
                         If DealAddress = "" Then
-                            DealAddress = GetHtmlCode.GetContent(Web_ContentStr, "管理体系认证:</td>", "</td>", 0)
+                            DealAddress = sget.GetContent(Web_ContentStr, "管理体系认证:</td>", "</td>", 0)
                         End If
 
-                        Brand = GetHtmlCode.GetContent(Web_ContentStr, "经营品牌：</th>", "</td>", 0)
+                        Brand = sget.GetContent(Web_ContentStr, "经营品牌：</th>", "</td>", 0)
                         If Brand = "" Then
-                            Brand = GetHtmlCode.GetContent(Web_ContentStr, "经营品牌:</th>", "</td>", 0)
+                            Brand = sget.GetContent(Web_ContentStr, "经营品牌:</th>", "</td>", 0)
                         End If
                         If Brand = "" Then
-                            Brand = GetHtmlCode.GetContent(Web_ContentStr, "经营品牌：</td>", "</td>", 0)
+                            Brand = sget.GetContent(Web_ContentStr, "经营品牌：</td>", "</td>", 0)
                             If Brand = "" Then
-                                Brand = GetHtmlCode.GetContent(Web_ContentStr, "经营品牌:</td>", "</td>", 0)
+                                Brand = sget.GetContent(Web_ContentStr, "经营品牌:</td>", "</td>", 0)
                             End If
                         End If
 
-                        Markets = GetHtmlCode.GetContent(Web_ContentStr, "主要市场：</th>", "</td>", 0)
+                        Markets = sget.GetContent(Web_ContentStr, "主要市场：</th>", "</td>", 0)
                         If Markets = "" Then
-                            Markets = GetHtmlCode.GetContent(Web_ContentStr, "主要市场:</th>", "</td>", 0)
+                            Markets = sget.GetContent(Web_ContentStr, "主要市场:</th>", "</td>", 0)
                         End If
                         If Markets = "" Then
-                            Markets = GetHtmlCode.GetContent(Web_ContentStr, "主要市场：</td>", "</td>", 0)
+                            Markets = sget.GetContent(Web_ContentStr, "主要市场：</td>", "</td>", 0)
                             If Markets = "" Then
-                                Markets = GetHtmlCode.GetContent(Web_ContentStr, "主要市场:</td>", "</td>", 0)
+                                Markets = sget.GetContent(Web_ContentStr, "主要市场:</td>", "</td>", 0)
                             End If
                         End If
 
-                        Certification = GetHtmlCode.GetContent(Web_ContentStr, "质量认证：</th>", "</td>", 0)
+                        Certification = sget.GetContent(Web_ContentStr, "质量认证：</th>", "</td>", 0)
                         If Certification = "" Then
-                            Certification = GetHtmlCode.GetContent(Web_ContentStr, "质量认证:</th>", "</td>", 0)
+                            Certification = sget.GetContent(Web_ContentStr, "质量认证:</th>", "</td>", 0)
                         End If
                         If Certification = "" Then
-                            Certification = GetHtmlCode.GetContent(Web_ContentStr, "质量认证：</td>", "</td>", 0)
+                            Certification = sget.GetContent(Web_ContentStr, "质量认证：</td>", "</td>", 0)
                             If Certification = "" Then
-                                Certification = GetHtmlCode.GetContent(Web_ContentStr, "质量认证:</td>", "</td>", 0)
+                                Certification = sget.GetContent(Web_ContentStr, "质量认证:</td>", "</td>", 0)
                             End If
                         End If
 
-                        CompanyContext = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyContext))
-                        Product = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Product))
-                        Industry = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Industry))
-                        CompanyType = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyType))
-                        CompanyMode = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyMode))
-                        RegCapital = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(RegCapital))
-                        RegAddress = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(RegAddress))
-                        Employee = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Employee))
-                        RegDate = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(RegDate))
-                        Corporation = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Corporation))
-                        MostlyClient = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(MostlyClient))
-                        Turnover = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Turnover))
-                        DealAddress = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(DealAddress))
-                        Brand = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Brand))
-                        Markets = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Markets))
-                        Certification = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Certification))
+                        CompanyContext = sget.DELSpace(sget.DELHtml(CompanyContext))
+                        Product = sget.DELSpace(sget.DELHtml(Product))
+                        Industry = sget.DELSpace(sget.DELHtml(Industry))
+                        CompanyType = sget.DELSpace(sget.DELHtml(CompanyType))
+                        CompanyMode = sget.DELSpace(sget.DELHtml(CompanyMode))
+                        RegCapital = sget.DELSpace(sget.DELHtml(RegCapital))
+                        RegAddress = sget.DELSpace(sget.DELHtml(RegAddress))
+                        Employee = sget.DELSpace(sget.DELHtml(Employee))
+                        RegDate = sget.DELSpace(sget.DELHtml(RegDate))
+                        Corporation = sget.DELSpace(sget.DELHtml(Corporation))
+                        MostlyClient = sget.DELSpace(sget.DELHtml(MostlyClient))
+                        Turnover = sget.DELSpace(sget.DELHtml(Turnover))
+                        DealAddress = sget.DELSpace(sget.DELHtml(DealAddress))
+                        Brand = sget.DELSpace(sget.DELHtml(Brand))
+                        Markets = sget.DELSpace(sget.DELHtml(Markets))
+                        Certification = sget.DELSpace(sget.DELHtml(Certification))
 
                         Call AddItem1("状态", "  >> 获取企业资料成功")
                     Else
@@ -986,12 +986,12 @@ Public Class FrmGet
     Private Sub GetInfo(ByVal URL As String)
         On Error Resume Next
         Dim PageSource As String
-        Dim GetHtmlCode As New SumGetCls
+        Dim sget As New SumGetCls
 
         Dim SearchListURL As String
         SearchListURL = URL
         SearchListURL = Replace(SearchListURL, "amp;", "")
-        PageSource = GetHtmlCode.GetHtmlCode(SearchListURL, "", aspcookies, SearchListURL)
+        PageSource = sget.GetHtmlCode(SearchListURL, "", aspcookies, SearchListURL)
         Call OpenWeb()
         Call AddItem1("状态", Now() & " 采集第" & PageID & " 个列表页的滚动加载项：" & SearchListURL)
 
@@ -1011,14 +1011,14 @@ Public Class FrmGet
         Dim CardURL, ShowURL As String
         For i = 1 To m
 
-            DataListIDStr = GetHtmlCode.GetContent(MySplit(i), "href=""http://", ".b2b.hc360.com", 0)
+            DataListIDStr = sget.GetContent(MySplit(i), "href=""http://", ".b2b.hc360.com", 0)
 
             CardURL = "http://" & DataListIDStr & ".b2b.hc360.com/pubinfo/businesscard.html"
 
             Call AddItem1("状态", Now() & " 开始采集第" & PageID & "页的滚动加载项 " & m & "/" & i & "条数据，网址：" & CardURL)
 
             Dim Web_Content As String
-            Web_Content = GetHtmlCode.GetPageCode(CardURL, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
+            Web_Content = sget.GetPageCode(CardURL, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
             Call OpenWeb()
 
             If Web_Content = "" Then
@@ -1034,140 +1034,140 @@ Public Class FrmGet
 
             If InStr(Web_Content, "华夏邓白氏") > 0 Or InStr(Web_Content, "资质认证") > 0 Then
                 MemberType = "卖买通会员"
-                CompanyName = GetHtmlCode.GetContent(Web_Content, "var infoname=""", """;", 0)
-                LinkMan = GetHtmlCode.GetContent(Web_Content, "var companyContactor=""", """;", 0)
-                Mobile = GetHtmlCode.GetContent(Web_Content, "手机：", "<br/>", 0) 'mobile
+                CompanyName = sget.GetContent(Web_Content, "var infoname=""", """;", 0)
+                LinkMan = sget.GetContent(Web_Content, "var companyContactor=""", """;", 0)
+                Mobile = sget.GetContent(Web_Content, "手机：", "<br/>", 0) 'mobile
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "手机</span>：</div>", "</div>", 0)
-                    Mobile = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Mobile))
+                    Mobile = sget.GetContent(Web_Content, "手机</span>：</div>", "</div>", 0)
+                    Mobile = sget.DELSpace(sget.DELHtml(Mobile))
                 End If
                 If InStr(Mobile, "****") > 0 Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "<input type=""hidden"" id=""mp_id"" value=""", """", 0)
+                    Mobile = sget.GetContent(Web_Content, "<input type=""hidden"" id=""mp_id"" value=""", """", 0)
                 End If
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "<span class=""conLeft"">手机：</span><span class=""conRight"">", "</span>", 0)
+                    Mobile = sget.GetContent(Web_Content, "<span class=""conLeft"">手机：</span><span class=""conRight"">", "</span>", 0)
                 End If
-                Phone = GetHtmlCode.GetContent(Web_Content, "电话：", "<br/>", 0)
+                Phone = sget.GetContent(Web_Content, "电话：", "<br/>", 0)
                 If Phone = "" Then
-                    Phone = GetHtmlCode.GetContent(Web_Content, "电话</span>：</div>", "</div>", 0)
-                    Phone = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Phone))
+                    Phone = sget.GetContent(Web_Content, "电话</span>：</div>", "</div>", 0)
+                    Phone = sget.DELSpace(sget.DELHtml(Phone))
                 End If
                 If InStr(Phone, "****") > 0 Then
-                    Phone = GetHtmlCode.GetContent(Web_Content, "<input type=""hidden"" id=""telephone_id"" value=""", """", 0)
+                    Phone = sget.GetContent(Web_Content, "<input type=""hidden"" id=""telephone_id"" value=""", """", 0)
                 End If
-                Fax = GetHtmlCode.GetContent(Web_Content, "传真：", "<br/>", 0)
+                Fax = sget.GetContent(Web_Content, "传真：", "<br/>", 0)
                 If Fax = "" Then
-                    Fax = GetHtmlCode.GetContent(Web_Content, "传真</span>：</div>", "</div>", 0)
-                    Fax = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Fax))
+                    Fax = sget.GetContent(Web_Content, "传真</span>：</div>", "</div>", 0)
+                    Fax = sget.DELSpace(sget.DELHtml(Fax))
                 End If
                 If InStr(Fax, "****") > 0 Then
-                    Fax = GetHtmlCode.GetContent(Web_Content, "<input type=""hidden"" id=""fax_id"" value=""", """", 0)
+                    Fax = sget.GetContent(Web_Content, "<input type=""hidden"" id=""fax_id"" value=""", """", 0)
                 End If
-                Email = GetHtmlCode.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
-                Duty = GetHtmlCode.GetContent(Web_Content, "</em>（", "）</span>", 0) 'orl position acount-name
-                Address = GetHtmlCode.GetContent(Web_Content, "地址</span>：</div>", "</div>", 0)
-                Address = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Address))
-                WebURL = GetHtmlCode.GetContent(Web_Content, "<span>公司主页</span>：</div>", "</div>", 0)
-                WebURL = GetHtmlCode.GetContent(WebURL, "<a href=""", """", 0)
-                WebURL = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(WebURL))
+                Email = sget.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
+                Duty = sget.GetContent(Web_Content, "</em>（", "）</span>", 0) 'orl position acount-name
+                Address = sget.GetContent(Web_Content, "地址</span>：</div>", "</div>", 0)
+                Address = sget.DELSpace(sget.DELHtml(Address))
+                WebURL = sget.GetContent(Web_Content, "<span>公司主页</span>：</div>", "</div>", 0)
+                WebURL = sget.GetContent(WebURL, "<a href=""", """", 0)
+                WebURL = sget.DELSpace(sget.DELHtml(WebURL))
             Else
                 MemberType = "普通会员"
-                CompanyName = GetHtmlCode.GetContent(Web_Content, "var infoname=""", """;", 0)
-                LinkMan = GetHtmlCode.GetContent(Web_Content, "var companyContactor=""", """;", 0)
-                Duty = GetHtmlCode.GetContent(Web_Content, "</a>（", "）</span>", 0) 'orl position acount-name
+                CompanyName = sget.GetContent(Web_Content, "var infoname=""", """;", 0)
+                LinkMan = sget.GetContent(Web_Content, "var companyContactor=""", """;", 0)
+                Duty = sget.GetContent(Web_Content, "</a>（", "）</span>", 0) 'orl position acount-name
                 If Duty = "" Then
-                    Duty = GetHtmlCode.GetContent(Web_Content, "</em>（", "）</span>", 0)
+                    Duty = sget.GetContent(Web_Content, "</em>（", "）</span>", 0)
                 End If
 
-                Mobile = GetHtmlCode.GetContent(Web_Content, "手机</span><span>：", "</span>", 0) 'mobile
+                Mobile = sget.GetContent(Web_Content, "手机</span><span>：", "</span>", 0) 'mobile
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "手机</span>：</div>", "</div>", 0)
-                    Mobile = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Mobile))
+                    Mobile = sget.GetContent(Web_Content, "手机</span>：</div>", "</div>", 0)
+                    Mobile = sget.DELSpace(sget.DELHtml(Mobile))
                 End If
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "<span class=""conLeft"">手机：</span><span class=""conRight"">", "</span>", 0)
+                    Mobile = sget.GetContent(Web_Content, "<span class=""conLeft"">手机：</span><span class=""conRight"">", "</span>", 0)
                 End If
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "手机号</span><em>：", "</em></div>", 0) 'mobile
+                    Mobile = sget.GetContent(Web_Content, "手机号</span><em>：", "</em></div>", 0) 'mobile
                 End If
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "<span>手机：</span>", "</li>", 0)
+                    Mobile = sget.GetContent(Web_Content, "<span>手机：</span>", "</li>", 0)
                 End If
                 If InStr(Mobile, "****") > 0 Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "<input type=""hidden"" id=""mp_id"" value=""", """", 0)
+                    Mobile = sget.GetContent(Web_Content, "<input type=""hidden"" id=""mp_id"" value=""", """", 0)
                 End If
                 If Mobile = "" Then
-                    Mobile = GetHtmlCode.GetContent(Web_Content, "var mp = """, """", 0)
+                    Mobile = sget.GetContent(Web_Content, "var mp = """, """", 0)
                 End If
-                Phone = GetHtmlCode.GetContent(Web_Content, "电话</span><span>：", "</span>", 0)
+                Phone = sget.GetContent(Web_Content, "电话</span><span>：", "</span>", 0)
                 If Phone = "" Then
-                    Phone = GetHtmlCode.GetContent(Web_Content, "电话</span>：</div>", "</div>", 0)
-                    Phone = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Phone))
+                    Phone = sget.GetContent(Web_Content, "电话</span>：</div>", "</div>", 0)
+                    Phone = sget.DELSpace(sget.DELHtml(Phone))
                 End If
                 If Phone = "" Then
-                    Phone = GetHtmlCode.GetContent(Web_Content, "电话</span><em>：", "</em></div>", 0)
+                    Phone = sget.GetContent(Web_Content, "电话</span><em>：", "</em></div>", 0)
                 End If
                 If InStr(Phone, "****") > 0 Then
-                    Phone = GetHtmlCode.GetContent(Web_Content, "<input type=""hidden"" id=""telephone_id"" value=""", """", 0)
+                    Phone = sget.GetContent(Web_Content, "<input type=""hidden"" id=""telephone_id"" value=""", """", 0)
                 End If
                 If Phone = "" Then
-                    Phone = GetHtmlCode.GetContent(Web_Content, "var tel = """, """", 0)
+                    Phone = sget.GetContent(Web_Content, "var tel = """, """", 0)
                 End If
-                Fax = GetHtmlCode.GetContent(Web_Content, "传真</span><span>：", "</span>", 0)
+                Fax = sget.GetContent(Web_Content, "传真</span><span>：", "</span>", 0)
                 If Fax = "" Then
-                    Fax = GetHtmlCode.GetContent(Web_Content, "传真</span>：</div>", "</div>", 0)
-                    Fax = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Fax))
-                End If
-                If Fax = "" Then
-                    Fax = GetHtmlCode.GetContent(Web_Content, "传真</span><em>：", "</em></div>", 0)
+                    Fax = sget.GetContent(Web_Content, "传真</span>：</div>", "</div>", 0)
+                    Fax = sget.DELSpace(sget.DELHtml(Fax))
                 End If
                 If Fax = "" Then
-                    Fax = GetHtmlCode.GetContent(Web_Content, "<span>传真：</span>", "</li>", 0)
+                    Fax = sget.GetContent(Web_Content, "传真</span><em>：", "</em></div>", 0)
+                End If
+                If Fax = "" Then
+                    Fax = sget.GetContent(Web_Content, "<span>传真：</span>", "</li>", 0)
                 End If
                 If InStr(Fax, "****") > 0 Then '如果有****则加密了.
-                    Fax = GetHtmlCode.GetContent(Web_Content, "<input type=""hidden"" id=""fax_id"" value=""", """", 0)
+                    Fax = sget.GetContent(Web_Content, "<input type=""hidden"" id=""fax_id"" value=""", """", 0)
                 End If
                 If Fax = "" Then
-                    Fax = GetHtmlCode.GetContent(Web_Content, "var fax = """, """", 0)
+                    Fax = sget.GetContent(Web_Content, "var fax = """, """", 0)
                 End If
-                Address = GetHtmlCode.GetContent(Web_Content, "地址</span>：</div>", "</div>", 0)
-                Address = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Address))
+                Address = sget.GetContent(Web_Content, "地址</span>：</div>", "</div>", 0)
+                Address = sget.DELSpace(sget.DELHtml(Address))
 
-                Email = GetHtmlCode.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
-                WebURL = GetHtmlCode.GetContent(Web_Content, "<span>公司主页</span>：</div>", "</div>", 0)
-                WebURL = GetHtmlCode.GetContent(WebURL, "<a href=""", """", 0)
-                WebURL = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(WebURL))
+                Email = sget.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
+                WebURL = sget.GetContent(Web_Content, "<span>公司主页</span>：</div>", "</div>", 0)
+                WebURL = sget.GetContent(WebURL, "<a href=""", """", 0)
+                WebURL = sget.DELSpace(sget.DELHtml(WebURL))
 
                 If CompanyName = "" Then
-                    CompanyName = GetHtmlCode.GetContent(Web_Content, "companyName = """, """", 0)
+                    CompanyName = sget.GetContent(Web_Content, "companyName = """, """", 0)
                 End If
                 If CompanyName = "" Then
-                    CompanyName = GetHtmlCode.GetContent(Web_Content, "<h3>", "</h3>", 0) 'prof_name
+                    CompanyName = sget.GetContent(Web_Content, "<h3>", "</h3>", 0) 'prof_name
                 End If
                 If LinkMan = "" Then
-                    LinkMan = GetHtmlCode.GetContent(Web_Content, "联系人：<span>", "&nbsp;", 0) 'acount name
+                    LinkMan = sget.GetContent(Web_Content, "联系人：<span>", "&nbsp;", 0) 'acount name
                 End If
                 If Duty = "" Then
-                    Duty = GetHtmlCode.GetContent(Web_Content, "var duty = """, """;", 0) 'orl position acount-name
+                    Duty = sget.GetContent(Web_Content, "var duty = """, """;", 0) 'orl position acount-name
                 End If
                 If Address = "" Then
-                    Address = GetHtmlCode.GetContent(Web_Content, "<span>经营地址</span><em>：", "</em></div>", 0) '地址
+                    Address = sget.GetContent(Web_Content, "<span>经营地址</span><em>：", "</em></div>", 0) '地址
                 End If
                 If Address = "" Then
-                    Address = GetHtmlCode.GetContent(Web_Content, "<span>地址：</span>", "</li>", 0) '地址
+                    Address = sget.GetContent(Web_Content, "<span>地址：</span>", "</li>", 0) '地址
                 End If
 
             End If
 
-            CompanyName = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyName))
-            LinkMan = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(LinkMan))
-            Duty = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Duty))
-            Mobile = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Mobile))
-            Phone = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Phone))
-            Fax = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Fax))
-            Address = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Address))
-            Email = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Email))
-            WebURL = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(WebURL))
+            CompanyName = sget.DELSpace(sget.DELHtml(CompanyName))
+            LinkMan = sget.DELSpace(sget.DELHtml(LinkMan))
+            Duty = sget.DELSpace(sget.DELHtml(Duty))
+            Mobile = sget.DELSpace(sget.DELHtml(Mobile))
+            Phone = sget.DELSpace(sget.DELHtml(Phone))
+            Fax = sget.DELSpace(sget.DELHtml(Fax))
+            Address = sget.DELSpace(sget.DELHtml(Address))
+            Email = sget.DELSpace(sget.DELHtml(Email))
+            WebURL = sget.DELSpace(sget.DELHtml(WebURL))
 
             If WebURL = "" Then
                 WebURL = Replace(CardURL, "/shop/company.html", "")
@@ -1183,7 +1183,7 @@ Public Class FrmGet
                     If k <> "" Then
                         k = Replace(k, """", "")
                         Dim gh As String
-                        gh = GetHtmlCode.GetRegexString(k, "/.*.hc360.com")
+                        gh = sget.GetRegexString(k, "/.*.hc360.com")
                         If gh = "" Then
                             Newid = Newid & "http:/" & k.Trim
                         End If
@@ -1199,9 +1199,9 @@ Public Class FrmGet
             Dim Employee, RegDate, Corporation, MostlyClient, Turnover, DealAddress, Brand, Markets, Certification As String
             If XML_IfGetCompanyInfo Then '获取展示页
                 ShowURL = "http://" & DataListIDStr & ".b2b.hc360.com/shop/show.html"
-                Web_Content = GetHtmlCode.GetHtmlCode(ShowURL, "gb2312", "", "")
+                Web_Content = sget.GetHtmlCode(ShowURL, "gb2312", "", "")
                 If Web_Content = "" Then
-                    Web_Content = GetHtmlCode.GetPageCode(ShowURL, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
+                    Web_Content = sget.GetPageCode(ShowURL, "Default", HttpTimeout, chkUseProxy, txtProxyAddress, txtProxyPort, txtUserName, txtPassword, txtDomain, Nothing)
                     If Web_Content = "" Then
                         Call AddItem1("状态", "  >> 获取企业资料失败[" & ShowURL & "]")
                         Exit Sub
@@ -1209,130 +1209,130 @@ Public Class FrmGet
 
                 End If
                 '公司简介
-                CompanyContext = GetHtmlCode.GetContent(Web_Content, "<!--公司介绍columnbox End-->", "<!--详细信息start-->", 0)
-                CompanyContext = GetHtmlCode.GetContent(CompanyContext, "<span>", "</span>", 0)
-                Product = GetHtmlCode.GetContent(Web_Content, "主营产品或服务：</th>", "</td>", 0)
+                CompanyContext = sget.GetContent(Web_Content, "<!--公司介绍columnbox End-->", "<!--详细信息start-->", 0)
+                CompanyContext = sget.GetContent(CompanyContext, "<span>", "</span>", 0)
+                Product = sget.GetContent(Web_Content, "主营产品或服务：</th>", "</td>", 0)
                 If Product = "" Then
-                    Product = GetHtmlCode.GetContent(Web_Content, "主营产品或服务:</th>", "</td>", 0)
+                    Product = sget.GetContent(Web_Content, "主营产品或服务:</th>", "</td>", 0)
                 End If
                 If Product = "" Then
-                    Product = GetHtmlCode.GetContent(Web_Content, "主营产品或服务：</td>", "</td>", 0)
+                    Product = sget.GetContent(Web_Content, "主营产品或服务：</td>", "</td>", 0)
                 End If
-                Industry = GetHtmlCode.GetContent(Web_Content, "主营行业：</th>", "</td>", 0)
+                Industry = sget.GetContent(Web_Content, "主营行业：</th>", "</td>", 0)
                 If Industry = "" Then
-                    Industry = GetHtmlCode.GetContent(Web_Content, "主营行业:</th>", "</td>", 0)
+                    Industry = sget.GetContent(Web_Content, "主营行业:</th>", "</td>", 0)
                 End If
                 If Industry = "" Then
-                    Industry = GetHtmlCode.GetContent(Web_Content, "主营行业：</td>", "</td>", 0)
+                    Industry = sget.GetContent(Web_Content, "主营行业：</td>", "</td>", 0)
                 End If
-                CompanyType = GetHtmlCode.GetContent(Web_Content, "企业类型：</th>", "</td>", 0)
+                CompanyType = sget.GetContent(Web_Content, "企业类型：</th>", "</td>", 0)
                 If CompanyType = "" Then
-                    CompanyType = GetHtmlCode.GetContent(Web_Content, "企业类型：</td>", "</td>", 0)
+                    CompanyType = sget.GetContent(Web_Content, "企业类型：</td>", "</td>", 0)
                 End If
-                CompanyMode = GetHtmlCode.GetContent(Web_Content, "经营模式：</th>", "</td>", 0)
+                CompanyMode = sget.GetContent(Web_Content, "经营模式：</th>", "</td>", 0)
                 If CompanyMode = "" Then
-                    CompanyMode = GetHtmlCode.GetContent(Web_Content, "经营模式：</td>", "</td>", 0)
+                    CompanyMode = sget.GetContent(Web_Content, "经营模式：</td>", "</td>", 0)
                 End If
-                RegCapital = GetHtmlCode.GetContent(Web_Content, "注册资本：</th>", "</td>", 0)
+                RegCapital = sget.GetContent(Web_Content, "注册资本：</th>", "</td>", 0)
                 If RegCapital = "" Then
-                    RegCapital = GetHtmlCode.GetContent(Web_Content, "注册资本:</th>", "</td>", 0)
+                    RegCapital = sget.GetContent(Web_Content, "注册资本:</th>", "</td>", 0)
                 End If
                 If RegCapital = "" Then
-                    RegCapital = GetHtmlCode.GetContent(Web_Content, "注册资本：</td>", "</td>", 0)
+                    RegCapital = sget.GetContent(Web_Content, "注册资本：</td>", "</td>", 0)
                     If RegCapital = "" Then
-                        RegCapital = GetHtmlCode.GetContent(Web_Content, "注册资本:</td>", "</td>", 0)
+                        RegCapital = sget.GetContent(Web_Content, "注册资本:</td>", "</td>", 0)
                     End If
                 End If
-                RegAddress = GetHtmlCode.GetContent(Web_Content, "注册地址：</th>", "</td>", 0)
+                RegAddress = sget.GetContent(Web_Content, "注册地址：</th>", "</td>", 0)
                 If RegAddress = "" Then
-                    RegAddress = GetHtmlCode.GetContent(Web_Content, "注册地址:</th>", "</td>", 0)
+                    RegAddress = sget.GetContent(Web_Content, "注册地址:</th>", "</td>", 0)
                 End If
                 If RegAddress = "" Then
-                    RegAddress = GetHtmlCode.GetContent(Web_Content, "注册地址：</td>", "</td>", 0)
+                    RegAddress = sget.GetContent(Web_Content, "注册地址：</td>", "</td>", 0)
                 End If
-                Employee = GetHtmlCode.GetContent(Web_Content, "员工人数：</th>", "</td>", 0)
+                Employee = sget.GetContent(Web_Content, "员工人数：</th>", "</td>", 0)
                 If Employee = "" Then
-                    Employee = GetHtmlCode.GetContent(Web_Content, "员工人数:</th>", "</td>", 0)
+                    Employee = sget.GetContent(Web_Content, "员工人数:</th>", "</td>", 0)
                 End If
                 If Employee = "" Then
-                    Employee = GetHtmlCode.GetContent(Web_Content, "员工人数：</td>", "</td>", 0)
+                    Employee = sget.GetContent(Web_Content, "员工人数：</td>", "</td>", 0)
                 End If
-                RegDate = GetHtmlCode.GetContent(Web_Content, "公司成立时间：</th>", "</td>", 0)
+                RegDate = sget.GetContent(Web_Content, "公司成立时间：</th>", "</td>", 0)
                 If RegDate = "" Then
-                    RegDate = GetHtmlCode.GetContent(Web_Content, "公司成立时间：</td>", "</td>", 0)
+                    RegDate = sget.GetContent(Web_Content, "公司成立时间：</td>", "</td>", 0)
                 End If
-                Corporation = GetHtmlCode.GetContent(Web_Content, "法定代表人/负责人：</th>", "</td>", 0)
+                Corporation = sget.GetContent(Web_Content, "法定代表人/负责人：</th>", "</td>", 0)
                 If Corporation = "" Then
-                    Corporation = GetHtmlCode.GetContent(Web_Content, "法定代表人/负责人：</td>", "</td>", 0)
+                    Corporation = sget.GetContent(Web_Content, "法定代表人/负责人：</td>", "</td>", 0)
                 End If
-                MostlyClient = GetHtmlCode.GetContent(Web_Content, "主要客户群：</th>", "</td>", 0)
+                MostlyClient = sget.GetContent(Web_Content, "主要客户群：</th>", "</td>", 0)
                 If MostlyClient = "" Then
-                    MostlyClient = GetHtmlCode.GetContent(Web_Content, "主要客户群:</td>", "</td>", 0)
+                    MostlyClient = sget.GetContent(Web_Content, "主要客户群:</td>", "</td>", 0)
                 End If
-                Turnover = GetHtmlCode.GetContent(Web_Content, "年营业额：</th>", "</td>", 0)
+                Turnover = sget.GetContent(Web_Content, "年营业额：</th>", "</td>", 0)
                 If Turnover = "" Then
-                    Turnover = GetHtmlCode.GetContent(Web_Content, "年营业额:</th>", "</td>", 0)
+                    Turnover = sget.GetContent(Web_Content, "年营业额:</th>", "</td>", 0)
                 End If
                 If Turnover = "" Then
-                    Turnover = GetHtmlCode.GetContent(Web_Content, "年营业额：</td>", "</td>", 0)
+                    Turnover = sget.GetContent(Web_Content, "年营业额：</td>", "</td>", 0)
                     If Turnover = "" Then
-                        Turnover = GetHtmlCode.GetContent(Web_Content, "年营业额:</td>", "</td>", 0)
+                        Turnover = sget.GetContent(Web_Content, "年营业额:</td>", "</td>", 0)
                     End If
                 End If
-                DealAddress = GetHtmlCode.GetContent(Web_Content, "管理体系认证：</th>", "</td>", 0)
+                DealAddress = sget.GetContent(Web_Content, "管理体系认证：</th>", "</td>", 0)
                 If DealAddress = "" Then
-                    DealAddress = GetHtmlCode.GetContent(Web_Content, "管理体系认证:</td>", "</td>", 0)
+                    DealAddress = sget.GetContent(Web_Content, "管理体系认证:</td>", "</td>", 0)
                 End If
 
-                Brand = GetHtmlCode.GetContent(Web_Content, "经营品牌：</th>", "</td>", 0)
+                Brand = sget.GetContent(Web_Content, "经营品牌：</th>", "</td>", 0)
                 If Brand = "" Then
-                    Brand = GetHtmlCode.GetContent(Web_Content, "经营品牌:</th>", "</td>", 0)
+                    Brand = sget.GetContent(Web_Content, "经营品牌:</th>", "</td>", 0)
                 End If
                 If Brand = "" Then
-                    Brand = GetHtmlCode.GetContent(Web_Content, "经营品牌：</td>", "</td>", 0)
+                    Brand = sget.GetContent(Web_Content, "经营品牌：</td>", "</td>", 0)
                     If Brand = "" Then
-                        Brand = GetHtmlCode.GetContent(Web_Content, "经营品牌:</td>", "</td>", 0)
+                        Brand = sget.GetContent(Web_Content, "经营品牌:</td>", "</td>", 0)
                     End If
                 End If
 
-                Markets = GetHtmlCode.GetContent(Web_Content, "主要市场：</th>", "</td>", 0)
+                Markets = sget.GetContent(Web_Content, "主要市场：</th>", "</td>", 0)
                 If Markets = "" Then
-                    Markets = GetHtmlCode.GetContent(Web_Content, "主要市场:</th>", "</td>", 0)
+                    Markets = sget.GetContent(Web_Content, "主要市场:</th>", "</td>", 0)
                 End If
                 If Markets = "" Then
-                    Markets = GetHtmlCode.GetContent(Web_Content, "主要市场：</td>", "</td>", 0)
+                    Markets = sget.GetContent(Web_Content, "主要市场：</td>", "</td>", 0)
                     If Markets = "" Then
-                        Markets = GetHtmlCode.GetContent(Web_Content, "主要市场:</td>", "</td>", 0)
+                        Markets = sget.GetContent(Web_Content, "主要市场:</td>", "</td>", 0)
                     End If
                 End If
 
-                Certification = GetHtmlCode.GetContent(Web_Content, "质量认证：</th>", "</td>", 0)
+                Certification = sget.GetContent(Web_Content, "质量认证：</th>", "</td>", 0)
                 If Certification = "" Then
-                    Certification = GetHtmlCode.GetContent(Web_Content, "质量认证:</th>", "</td>", 0)
+                    Certification = sget.GetContent(Web_Content, "质量认证:</th>", "</td>", 0)
                 End If
                 If Certification = "" Then
-                    Certification = GetHtmlCode.GetContent(Web_Content, "质量认证：</td>", "</td>", 0)
+                    Certification = sget.GetContent(Web_Content, "质量认证：</td>", "</td>", 0)
                     If Certification = "" Then
-                        Certification = GetHtmlCode.GetContent(Web_Content, "质量认证:</td>", "</td>", 0)
+                        Certification = sget.GetContent(Web_Content, "质量认证:</td>", "</td>", 0)
                     End If
                 End If
 
-                CompanyContext = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyContext))
-                Product = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Product))
-                Industry = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Industry))
-                CompanyType = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyType))
-                CompanyMode = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(CompanyMode))
-                RegCapital = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(RegCapital))
-                RegAddress = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(RegAddress))
-                Employee = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Employee))
-                RegDate = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(RegDate))
-                Corporation = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Corporation))
-                MostlyClient = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(MostlyClient))
-                Turnover = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Turnover))
-                DealAddress = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(DealAddress))
-                Brand = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Brand))
-                Markets = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Markets))
-                Certification = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(Certification))
+                CompanyContext = sget.DELSpace(sget.DELHtml(CompanyContext))
+                Product = sget.DELSpace(sget.DELHtml(Product))
+                Industry = sget.DELSpace(sget.DELHtml(Industry))
+                CompanyType = sget.DELSpace(sget.DELHtml(CompanyType))
+                CompanyMode = sget.DELSpace(sget.DELHtml(CompanyMode))
+                RegCapital = sget.DELSpace(sget.DELHtml(RegCapital))
+                RegAddress = sget.DELSpace(sget.DELHtml(RegAddress))
+                Employee = sget.DELSpace(sget.DELHtml(Employee))
+                RegDate = sget.DELSpace(sget.DELHtml(RegDate))
+                Corporation = sget.DELSpace(sget.DELHtml(Corporation))
+                MostlyClient = sget.DELSpace(sget.DELHtml(MostlyClient))
+                Turnover = sget.DELSpace(sget.DELHtml(Turnover))
+                DealAddress = sget.DELSpace(sget.DELHtml(DealAddress))
+                Brand = sget.DELSpace(sget.DELHtml(Brand))
+                Markets = sget.DELSpace(sget.DELHtml(Markets))
+                Certification = sget.DELSpace(sget.DELHtml(Certification))
 
                 Call AddItem1("状态", "  >> 获取企业资料成功")
             Else
@@ -1395,8 +1395,8 @@ Public Class FrmGet
     ''' </summary>
     Private Function ReCodeDo(ByVal str As String) As String
         If str = "" Then Return ""
-        Dim GetHtmlCode As New SumGetCls
-        ReCodeDo = GetHtmlCode.DELSpace(GetHtmlCode.DELHtml(str))
+        Dim sget As New SumGetCls
+        ReCodeDo = sget.DELSpace(sget.DELHtml(str))
         ReCodeDo = Replace(ReCodeDo, "&ldquo;", "")
         ReCodeDo = Replace(ReCodeDo, "&rdquo;", "")
         ReCodeDo = Replace(ReCodeDo, "&lt;", "")

@@ -24,12 +24,12 @@ Public Class frmBar
             Dim Sum As String
             Dim TotalPage As String
             Dim url As String
-            Dim TheSum As New SumGetCls
-            Sum = TheSum.GetContent(HtmlCode, "<DT id=right>共&nbsp;", "&nbsp;条，", 0)
-            TotalPage = TheSum.GetContent(HtmlCode, "&nbsp;条，", "&nbsp;页，浏览", 0)
+            Dim sget As New SumGetCls
+            Sum = sget.GetContent(HtmlCode, "<DT id=right>共&nbsp;", "&nbsp;条，", 0)
+            TotalPage = sget.GetContent(HtmlCode, "&nbsp;条，", "&nbsp;页，浏览", 0)
             ' Cut between the bold current page 1 and the link to page 2, then take its href.
-            url = TheSum.GetContent(HtmlCode, "浏览&nbsp;<FONT color=red><STRONG>1</STRONG></FONT>", "2</A>", 0)
-            url = TheSum.GetContent(url, "href=""", """>", 0)
+            url = sget.GetContent(HtmlCode, "浏览&nbsp;<FONT color=red><STRONG>1</STRONG></FONT>", "2</A>", 0)
+            url = sget.GetContent(url, "href=""", """>", 0)
             If Sum = "" Or TotalPage = "" Or url = "" Then
                 If n > 200 Then
                     Me.Timer1.Enabled = False
