@@ -644,7 +644,7 @@ Public Class FrmGet
                     WebURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/shop/company.html"
                     Call AddItem1("状态", Now() & " 开始采集第" & PageID & "页/" & m & "." & i & "条数据，网址：" & WebURLStr)
                     Dim strOutput, Web_ContentStr As String
-                    Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, Email, SiteUrl As String
+                    Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, QQ, SiteUrl As String
                     WebURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/pubinfo/businesscard.html"
                     Web_ContentStr = sget.GetHtmlCode(WebURLStr, "gb2312", "", "")
                     ' An empty first fetch is retried once with GetPageCode, using the proxy
@@ -695,9 +695,9 @@ Public Class FrmGet
                     CompanyURLStr = "https://" & DataListIDStr & ".b2b.hc360.com/shop/company.html"
                     Web_ContentStr = sget.GetHtmlCode(CompanyURLStr, "gb2312", "", "")
 
-                    ' The text between "uin=" and "&site" of the QQ contact link is kept in Email.
+                    ' The text between "uin=" and "&site" of the QQ contact link is kept in QQ.
                     ' It is saved into the PostCode field and shown under QQ号码.
-                    Email = sget.GetContent(Web_ContentStr, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0).Trim
+                    QQ = sget.GetContent(Web_ContentStr, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0).Trim
 
                     CompanyName = sget.DELSpace(sget.DELHtml(CompanyName))
                     LinkMan = sget.DELSpace(sget.DELHtml(LinkMan))
@@ -706,7 +706,7 @@ Public Class FrmGet
                     Phone = sget.DELSpace(sget.DELHtml(Phone))
                     Fax = sget.DELSpace(sget.DELHtml(Fax))
                     Address = sget.DELSpace(sget.DELHtml(Address))
-                    Email = sget.DELSpace(sget.DELHtml(Email))
+                    QQ = sget.DELSpace(sget.DELHtml(QQ))
                     SiteUrl = sget.DELSpace(sget.DELHtml(SiteUrl))
 
                     ' Without a site on the card, the fallback site is the shop's own address.
@@ -908,8 +908,8 @@ Public Class FrmGet
                     ' A record is kept only when a company name was found. Without one, InfoID and
                     ' the counters stay put and ErrNum is not reset.
                     If CompanyName <> "" Then '保存：取到td采集完毕。g+1 更新：PageId前面i+1及 已采集数
-                        Email = Replace(Email, "-", "")
-                        Email = Replace(Email, "—", "")
+                        QQ = Replace(QQ, "-", "")
+                        QQ = Replace(QQ, "—", "")
                         SiteUrl = Replace(SiteUrl, "—", "")
 
                         Product = Replace(Product, "—", "")
@@ -945,14 +945,14 @@ Public Class FrmGet
 
                         ' The output keeps 29 fields in the order AddItem1 maps to columns. Field
                         ' 10 is a single space, and the last field is the card address.
-                        strOutput = CompanyName & "||" & DataListIDStr & "||" & MemberType & "||" & LinkMan & "||" & Duty & "||" & Mobile & "||" & Phone & "||" & Fax & "||" & Address & "||" & Email & "|| ||" & SiteUrl & "||" & CompanyContext & "||" & Product & "||" & Industry & "||" & CompanyType & "||" & CompanyMode & "||" & RegCapital & "||" & RegAddress & "||" & Employee & "||" & RegDate & "||" & Corporation & "||" & MostlyClient & "||" & Turnover & "||" & DealAddress & "||" & Brand & "||" & Markets & "||" & Certification & "||" & WebURLStr
+                        strOutput = CompanyName & "||" & DataListIDStr & "||" & MemberType & "||" & LinkMan & "||" & Duty & "||" & Mobile & "||" & Phone & "||" & Fax & "||" & Address & "||" & QQ & "|| ||" & SiteUrl & "||" & CompanyContext & "||" & Product & "||" & Industry & "||" & CompanyType & "||" & CompanyMode & "||" & RegCapital & "||" & RegAddress & "||" & Employee & "||" & RegDate & "||" & Corporation & "||" & MostlyClient & "||" & Turnover & "||" & DealAddress & "||" & Brand & "||" & Markets & "||" & Certification & "||" & WebURLStr
                         ' True means no DataList row has this member ID yet. Only then is the
                         ' record shown and inserted. A duplicate goes to the error box and is
                         ' neither shown nor saved.
                         If SelectData(DataListIDStr) Then   '返回真 
                             Call AddItem1("保存", strOutput)
                             Call AddItem1("状态", Now() & " 采集信息 >> 成功!" & vbCrLf)
-                            Call SaveToData(CompanyName, DataListIDStr, MemberType, LinkMan, "", Duty, Mobile, Phone, Fax, Address, Email, SiteUrl, CompanyContext, Product, Industry, CompanyType, CompanyMode, RegCapital, RegAddress, Employee, RegDate, Corporation, MostlyClient, Turnover, DealAddress, Brand, Markets, Certification) '覆盖原有数据
+                            Call SaveToData(CompanyName, DataListIDStr, MemberType, LinkMan, "", Duty, Mobile, Phone, Fax, Address, QQ, SiteUrl, CompanyContext, Product, Industry, CompanyType, CompanyMode, RegCapital, RegAddress, Employee, RegDate, Corporation, MostlyClient, Turnover, DealAddress, Brand, Markets, Certification) '覆盖原有数据
                         Else
                             Call AddItem1("出错", Now() & " 该会员已经保存到数据，过滤去重，会员账号：" & DataListIDStr & "在第" & PageID & "页/" & i & "条，网址：" & WebURLStr)
 
@@ -1006,7 +1006,7 @@ Public Class FrmGet
         MySplit = Split(PageSource, "<dd class=""til"">")
         'UBound 返回指定数组的最大可用下标 分割后数组的大小 若索引值不为1则没有搜索到
         m = UBound(MySplit) '最大数量
-        Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, Email, WebURL As String
+        Dim CompanyName, LinkMan, Duty, MemberType, Mobile, Fax, Phone, Address, QQ, WebURL As String
         Dim DataListIDStr As String
         Dim CardURL, ShowURL As String
         For i = 1 To m
@@ -1063,7 +1063,7 @@ Public Class FrmGet
                 If InStr(Fax, "****") > 0 Then
                     Fax = sget.GetContent(Web_Content, "<input type=""hidden"" id=""fax_id"" value=""", """", 0)
                 End If
-                Email = sget.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
+                QQ = sget.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
                 Duty = sget.GetContent(Web_Content, "</em>（", "）</span>", 0) 'orl position acount-name
                 Address = sget.GetContent(Web_Content, "地址</span>：</div>", "</div>", 0)
                 Address = sget.DELSpace(sget.DELHtml(Address))
@@ -1133,7 +1133,7 @@ Public Class FrmGet
                 Address = sget.GetContent(Web_Content, "地址</span>：</div>", "</div>", 0)
                 Address = sget.DELSpace(sget.DELHtml(Address))
 
-                Email = sget.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
+                QQ = sget.GetContent(Web_Content, "wpa.qq.com/msgrd?v=3&uin=", "&site=qq&menu=yes", 0)
                 WebURL = sget.GetContent(Web_Content, "<span>公司主页</span>：</div>", "</div>", 0)
                 WebURL = sget.GetContent(WebURL, "<a href=""", """", 0)
                 WebURL = sget.DELSpace(sget.DELHtml(WebURL))
@@ -1166,7 +1166,7 @@ Public Class FrmGet
             Phone = sget.DELSpace(sget.DELHtml(Phone))
             Fax = sget.DELSpace(sget.DELHtml(Fax))
             Address = sget.DELSpace(sget.DELHtml(Address))
-            Email = sget.DELSpace(sget.DELHtml(Email))
+            QQ = sget.DELSpace(sget.DELHtml(QQ))
             WebURL = sget.DELSpace(sget.DELHtml(WebURL))
 
             If WebURL = "" Then
@@ -1344,8 +1344,8 @@ Public Class FrmGet
             If CompanyName <> "" Then '保存：取到td采集完毕。g+1 更新：PageId前面i+1及 已采集数
 
 
-                Email = Replace(Email, "-", "")
-                Email = Replace(Email, "—", "")
+                QQ = Replace(QQ, "-", "")
+                QQ = Replace(QQ, "—", "")
                 WebURL = Replace(WebURL, "—", "")
                 Product = Replace(Product, "—", "")
                 Industry = Replace(Industry, "—", "")
@@ -1373,11 +1373,11 @@ Public Class FrmGet
                 GetAllNum = GetAllNum + 1
                 GetInfoNum = GetInfoNum + 1
 
-                strOutput = CompanyName & "||" & DataListIDStr & "||" & MemberType & "||" & LinkMan & "||" & Duty & "||" & Mobile & "||" & Phone & "||" & Fax & "||" & Address & "||" & Email & "|| ||" & WebURL & "||" & CompanyContext & "||" & Product & "||" & Industry & "||" & CompanyType & "||" & CompanyMode & "||" & RegCapital & "||" & RegAddress & "||" & Employee & "||" & RegDate & "||" & Corporation & "||" & MostlyClient & "||" & Turnover & "||" & DealAddress & "||" & Brand & "||" & Markets & "||" & Certification & "||" & CardURL
+                strOutput = CompanyName & "||" & DataListIDStr & "||" & MemberType & "||" & LinkMan & "||" & Duty & "||" & Mobile & "||" & Phone & "||" & Fax & "||" & Address & "||" & QQ & "|| ||" & WebURL & "||" & CompanyContext & "||" & Product & "||" & Industry & "||" & CompanyType & "||" & CompanyMode & "||" & RegCapital & "||" & RegAddress & "||" & Employee & "||" & RegDate & "||" & Corporation & "||" & MostlyClient & "||" & Turnover & "||" & DealAddress & "||" & Brand & "||" & Markets & "||" & Certification & "||" & CardURL
                 If SelectData(DataListIDStr) Then   '返回真 
                     Call AddItem1("保存", strOutput)
                     Call AddItem1("状态", Now() & " 采集信息 >> 成功!" & vbCrLf)
-                    Call SaveToData(CompanyName, DataListIDStr, MemberType, LinkMan, "", Duty, Mobile, Phone, Fax, Address, Email, WebURL, CompanyContext, Product, Industry, CompanyType, CompanyMode, RegCapital, RegAddress, Employee, RegDate, Corporation, MostlyClient, Turnover, DealAddress, Brand, Markets, Certification) '覆盖原有数据
+                    Call SaveToData(CompanyName, DataListIDStr, MemberType, LinkMan, "", Duty, Mobile, Phone, Fax, Address, QQ, WebURL, CompanyContext, Product, Industry, CompanyType, CompanyMode, RegCapital, RegAddress, Employee, RegDate, Corporation, MostlyClient, Turnover, DealAddress, Brand, Markets, Certification) '覆盖原有数据
                 Else
                     Call AddItem1("出错", Now() & " 该会员已经保存到数据，过滤去重，会员账号：" & DataListIDStr & "在第" & PageID & "页/" & i & "条，网址：" & CardURL)
 
