@@ -107,7 +107,6 @@ Public Class FrmGet
             Case "utf-8" : bytes = System.Text.Encoding.UTF8.GetBytes(strParameter)
             Case "utf32" : bytes = System.Text.Encoding.UTF32.GetBytes(strParameter)
             Case "big5" : bytes = System.Text.Encoding.GetEncoding("big5").GetBytes(strParameter)
-            Case "utf32" : bytes = System.Text.Encoding.UTF32.GetBytes(strParameter)
             Case Else : bytes = System.Text.Encoding.Default.GetBytes(strParameter)
         End Select
 
