@@ -37,11 +37,14 @@ Namespace Global.MSXML2
 
         ' Synchronous: returns when the whole body is read. Any status code still gives its body.
         Public Sub send(Optional ByVal varBody As Object = Nothing) Implements XMLHTTP60.send
-            Dim Response As WebResponse
+            Dim Response As WebResponse = Nothing
             Try
                 Response = Request.GetResponse()
             Catch ex As WebException When ex.Response IsNot Nothing
                 Response = ex.Response
+            Finally
+                ' A thread aborted in GetResponse leaves Mono's request holding its connection.
+                If Response Is Nothing Then Request.Abort()
             End Try
             Using Response
                 Dim Buffer As New MemoryStream
