@@ -84,6 +84,8 @@ Public Class FrmSetup
         Dim Page As TabPage = TabControl1.SelectedTab
         If Page Is Nothing Then Exit Sub
         For Each frm As Control In Page.Controls
+            '正在采集的任务随其标签页停止
+            If TypeOf frm Is FrmGet AndAlso TaskHash(CType(frm, FrmGet).TaskFilePath) Is frm Then StopTask(CType(frm, FrmGet).TaskFilePath)
             If TypeOf frm Is Form Then CType(frm, Form).Close()
         Next
         TabControl1.TabPages.Remove(Page)
@@ -101,6 +103,14 @@ Public Class FrmSetup
         FrmIE.Show()
     End Sub
 
+    '关闭主窗口时关闭各标签页，以停止其采集线程
+    Private Sub FrmSetup_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        Do While TabControl1.TabCount > 0
+            TabControl1.SelectedTab = TabControl1.TabPages(0)
+            TabPageClose()
+        Loop
+    End Sub
+
     Private Sub 退出XToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 退出XToolStripMenuItem.Click
         Me.Close()
     End Sub
@@ -112,7 +122,11 @@ Public Class FrmSetup
 
     Private Sub 停止任务PToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 停止任务PToolStripMenuItem.Click
         If Lv_List.SelectedItems.Count = 0 Then Exit Sub
-        Dim TaskPath As String = Lv_List.SelectedItems(0).Tag
+        StopTask(Lv_List.SelectedItems(0).Tag)
+    End Sub
+
+    '停止任务
+    Private Sub StopTask(ByVal TaskPath As String)
         EditTaskState(TaskPath, 0)
         TaskHash.Remove(TaskPath)
         SetTaskImage(TaskPath, 0)

@@ -49,6 +49,35 @@ Public Class FrmSetupTests
     End Sub
 
     <Fact>
+    Public Sub ClosingACollectingTabStopsItsTaskAndClosingTheWindowEndsItsWorker()
+        UseSite()
+        Dim Setup = MainWindow()
+        Dim TaskPath As String = MakeTask("closetab", "130", "5", SearchUrl("阀门") & "&pnum={page}")
+        RunCommand(TaskPath, Setup.开始任务SToolStripMenuItem)
+        Dim Getter = OpenTab()
+        Assert.True(WaitFor(Function() Getter.DataGridView1.RowCount > 0))
+        ' A "[数据]" tab of the same task is not the one collecting: closing it leaves the task running.
+        RunCommand(TaskPath, Setup.查看数据VToolStripMenuItem)
+        Setup.TabPageClose()
+        Assert.Same(Getter, Setup.TaskHash(TaskPath))
+        Setup.TabControl1.SelectedTab = Getter.Parent
+        Setup.TabPageClose()
+        Assert.True(WorkerEnds(Getter))
+        Assert.Equal("0", TaskValue(TaskPath, "TaskState"))
+        Assert.False(Setup.TaskHash.ContainsKey(TaskPath))
+        Assert.Equal(0, TaskItem(TaskPath).ImageIndex)
+
+        RunCommand(TaskPath, Setup.开始任务SToolStripMenuItem)
+        Getter = OpenTab()
+        Assert.Same(Getter, Setup.TaskHash(TaskPath))
+        Assert.True(WaitFor(Function() Getter.DataGridView1.RowCount > 0))
+        ' Closing the main window closes its tabs the same way, so the worker ends.
+        Setup.Close()
+        Assert.True(WorkerEnds(Getter))
+        Assert.Equal("0", TaskValue(TaskPath, "TaskState"))
+    End Sub
+
+    <Fact>
     Public Sub ScheduleStartsTheListedTasksWhenItsTimeComes()
         UseSite()
         Dim Setup = MainWindow()
